@@ -924,7 +924,7 @@ Public Class Ribbon1
 
         ' The gallery is invalidated after every pick so Office calls
         ' SubGalleryUsualShapes_GetSelectedItemId again.
-        Invalidate("GalleryUsualShapes")
+        Invalidate("GalleryUsualShapesLarge")
 
     End Sub
 

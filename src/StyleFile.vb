@@ -76,13 +76,13 @@ Public Class StyleFile
         If (mPowerPointBank IsNot Nothing) Then
             ' Shapes held in the dictionary are released before their presentation is closed.
             For Each shape As Shape In mShapesDict.Values
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(shape)
+                If System.Runtime.InteropServices.Marshal.IsComObject(shape) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(shape)
             Next
             Try
                 mPowerPointBank.Close()
 
                 ' Release the COM object to decrement its reference count
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(mPowerPointBank)
+                If System.Runtime.InteropServices.Marshal.IsComObject(mPowerPointBank) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(mPowerPointBank)
             Catch ex As Exception
                 journal.Log("Could not close the style file", Journal.EntryType.Err)
             End Try

@@ -497,7 +497,7 @@ Partial Public NotInheritable Class ThisAddIn
         Utilities.Log("InsertLegend", Journal.EntryType.Telemetry)
         Dim legendForm As New InsertLegendForm
         legendForm.ShowDialog()
-        If legendForm.GetNextAction() = UserAction.OK Then
+        If legendForm.GetNextAction() = InsertLegendForm.FormResult.proceed Then
             Dim selectedLegendType As InsertLegendForm.LegendType = legendForm.GetLegendType
             Dim currentSlide As Slide = editingDocWindow.View.Slide
             Dim newShape As Shape = Nothing
@@ -570,7 +570,7 @@ Partial Public NotInheritable Class ThisAddIn
             If pastedRange IsNot Nothing Then
                 ' Releases the interop wrapper for the pasted range now rather than waiting for
                 ' garbage collection.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(pastedRange)
+                If System.Runtime.InteropServices.Marshal.IsComObject(pastedRange) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pastedRange)
             End If
             legendForm.Close()
             legendForm.Dispose()

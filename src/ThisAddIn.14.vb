@@ -21,9 +21,6 @@ Partial Public NotInheritable Class ThisAddIn
     Private mDefaultStColumnSpacing As Single = 5
     Private mDefaultStRowSpacing As Single = 5
 
-    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "17.0.0.0")>
-    Friend WithEvents Application As Microsoft.Office.Interop.PowerPoint.Application
-
     Public Delegate Sub KeyboardShortcutsSwitchedEventHandler(status As Boolean)
 
     Private WithEvents mTimer As New System.Timers.Timer
@@ -249,14 +246,14 @@ Partial Public NotInheritable Class ThisAddIn
                 If titleBox IsNot Nothing Then
                     ' The rectangle stays on the slide; only this COM reference is released, so
                     ' titleBox must not be used afterward.
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(titleBox)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(titleBox) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(titleBox)
                 End If
             End If
         End If
 
         If thePres IsNot Nothing Then
             ' Releases only the Slides collection reference; newSlide is returned and stays live.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(thePres)
+            If System.Runtime.InteropServices.Marshal.IsComObject(thePres) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(thePres)
         End If
 
         Return newSlide

@@ -193,7 +193,7 @@ Partial Public NotInheritable Class ThisAddIn
                 Dim arrangeDlg As New ArrangeAsTableForm(dw.Selection.ShapeRange.Count)
                 arrangeDlg.ShowDialog()
 
-                If arrangeDlg.actionAfterClose = ArrangeAsTableForm.ActionAfterClose.CreateTable Then
+                If arrangeDlg.actionAfterClose = ArrangeAsTableForm.FormResult.proceed Then
                     Dim progressDlg As ProgressForm = Nothing
                     ' A progress window is shown only for 15 or more shapes.
                     If dw.Selection.ShapeRange.Count >= 15 Then

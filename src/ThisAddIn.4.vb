@@ -404,7 +404,7 @@ Partial Public NotInheritable Class ThisAddIn
 
                 lIndentLevel = lDialogBreakTextBox.indentLevelSelected
 
-                If lDialogBreakTextBox.status = ProgressForm.FormStatus.ok Then
+                If lDialogBreakTextBox.status = BreakTextBox.FormResults.proceed Then
 
                     Dim lStart As Integer = 1
                     Dim lNext As Integer

@@ -812,7 +812,7 @@ Partial Public NotInheritable Class ThisAddIn
 
             ' This releases only the last shape reference held in theRect. The earlier shapes were
             ' reassigned away from theRect without an explicit release.
-            Marshal.ReleaseComObject(theRect)
+            If Marshal.IsComObject(theRect) Then Marshal.ReleaseComObject(theRect)
             theRect = Nothing
 
             Dim theGroup As Shape = Nothing

@@ -95,7 +95,7 @@ Partial Public NotInheritable Class ThisAddIn
                         MessageBox.Show($"The application has been updated to version {newVersion.ToString()}. The application will now restart.")
 
                         ' Restart the application
-                        Application.Restart()
+                        System.Windows.Forms.Application.Restart()
                     End If
                 Else
                     Dim currentVersion As Version = ad.CurrentVersion
@@ -639,5 +639,59 @@ Partial Public NotInheritable Class ThisAddIn
             Return False
         End If
     End Function
+
+    ''' <summary>
+    ''' Runs when the host has loaded the add-in: creates the user account, the style bank and the
+    ''' shape styles, wires the host's and the account's events, restores the saved options, marks
+    ''' nothing as copied or earmarked, and launches the licence checks and the telemetry upload.
+    ''' </summary>
+    Private Sub ThisAddIn_Startup() Handles Me.Startup
+        mUa = New UserAccount()
+        mVisualFactory = New VisualFactory()
+        mVisualStyle = New ShapeStyleParameters()
+        AddHandler mUa.UserStatusUpdated, AddressOf UserStatusUpdated
+        AddHandler Application.WindowSelectionChange, AddressOf InWindowSelectionChanged
+        AddHandler Application.PresentationClose, AddressOf PresentationClosed
+        AddHandler Application.AfterPresentationOpen, AddressOf PresentationOpened
+        mRoundedFlags = My.Settings.useRoundedFlags
+        mAskForSpacingArrangingSt = My.Settings.askForShapeTableSpacing
+        horizontalSpaceCopied = -1000
+        verticalSpaceCopied = -1000
+        topPositionCopied = -1000
+        leftPositionCopied = -1000
+        ResetEarmarkedVariables()
+        mUa.LaunchChecks()
+        If journal.TelemetryActivated Then
+            mTimer.Interval = 60000
+            mTimer.Start()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Undoes the start: stops the checks, the timer and the keyboard hook, unwires the events and
+    ''' closes the style bank.
+    ''' </summary>
+    Private Sub ThisAddIn_Shutdown() Handles Me.Shutdown
+        mTimer.Stop()
+        DeactivateKeyboardHook()
+        RemoveHandler Application.WindowSelectionChange, AddressOf InWindowSelectionChanged
+        RemoveHandler Application.PresentationClose, AddressOf PresentationClosed
+        RemoveHandler Application.AfterPresentationOpen, AddressOf PresentationOpened
+        RemoveHandler mUa.UserStatusUpdated, AddressOf UserStatusUpdated
+        mUa.PauseChecks()
+        mUa.Dispose()
+        mVisualFactory.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the shape; a shape that can't be deleted is left in place and the error is logged.
+    ''' </summary>
+    Public Sub SafeDeleteShape(shape As Microsoft.Office.Interop.PowerPoint.Shape)
+        Try
+            shape.Delete()
+        Catch ex As Exception
+            Utilities.Log("Could not delete the shape: " & ex.Message, Journal.EntryType.Err)
+        End Try
+    End Sub
 
 End Class

@@ -187,7 +187,7 @@ Public Class UserAccount
         ' Save the XDocument to the specified file path
         Try
             ' Code that might throw an exception
-            Using File.Create(targetFilePath)
+            Using IO.File.Create(targetFilePath)
             End Using
             xmlDoc.Save(targetFilePath)
             Return True ' Return true if save is successful
@@ -606,7 +606,7 @@ Public Class UserAccount
                 Utilities.Log("Error when accessing local user data. File path is null: " & ex.Message, Journal.EntryType.Err)
             Catch ex As ArgumentException
                 Utilities.Log("Error when accessing local user data. Invalid argument: " & ex.Message, Journal.EntryType.Err)
-            Catch ex As Security.SecurityException
+            Catch ex As System.Security.SecurityException
                 Utilities.Log("Error when accessing local user data. Security exception: " & ex.Message, Journal.EntryType.Err)
             Catch ex As Exception
                 Utilities.Log("Error when accessing local user data: " & ex.Message, Journal.EntryType.Err)

@@ -1,0 +1,671 @@
+' Stand-in for PowerPoint's Shape and the small objects hanging off it
+' (Microsoft.Office.Interop.PowerPoint): adjustments, tags, connector and picture formats.
+
+Imports Microsoft.Office.Core
+
+Namespace Microsoft.Office.Interop.PowerPoint
+
+    ''' <summary>
+    ''' A shape: autoshape, text box, placeholder, line, picture, table, freeform or group. A group's
+    ''' box is the union of its items' boxes; moving or sizing the group moves or sizes its items.
+    ''' </summary>
+    Public Class Shape
+        Private ReadOnly mApp As Application
+        Private ReadOnly mType As MsoShapeType
+        Private mAutoShapeType As MsoAutoShapeType
+        Private mLeft As Single
+        Private mTop As Single
+        Private mWidth As Single
+        Private mHeight As Single
+        Private mRotation As Single
+        Private mFill As FillFormat
+        Private mLine As LineFormat
+        Private mAdjustments As Adjustments
+        Private mTags As New Tags()
+        Private mTable As Table
+        Private mPictureFormat As PictureFormat
+        Private ReadOnly mConnectorFormat As New ConnectorFormat()
+        Private mPictureWidth As Single
+        Private mPictureHeight As Single
+        Friend mId As Integer
+        Friend mHorizontalFlip As MsoTriState = MsoTriState.msoFalse
+        Friend mVerticalFlip As MsoTriState = MsoTriState.msoFalse
+
+        ''' <summary>The items of a group, back to front (Nothing for other shapes).</summary>
+        Friend ReadOnly Items As List(Of Shape)
+
+        ''' <summary>The collection the shape is in, when it is not inside a group.</summary>
+        Friend Property Container As Shapes
+
+        ''' <summary>The group the shape is in, if any.</summary>
+        Friend Property ParentGroupShape As Shape
+
+        ''' <summary>True for the title placeholder.</summary>
+        Friend Property IsTitle As Boolean
+
+        ''' <summary>The text of shapes that hold text; Nothing for lines, pictures, tables and groups.</summary>
+        Friend Property Body As TextBody
+
+        Friend Sub New(app As Application, kind As MsoShapeType, autoType As MsoAutoShapeType)
+            mApp = app
+            mType = kind
+            mAutoShapeType = autoType
+            mAdjustments = New Adjustments(autoType)
+            Select Case kind
+                Case MsoShapeType.msoAutoShape, MsoShapeType.msoFreeform
+                    mFill = New FillFormat(True, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorAccent1))
+                    mLine = New LineFormat(True, &H8F522F, 1)
+                    Body = New TextBody()
+                Case MsoShapeType.msoTextBox, MsoShapeType.msoPlaceholder
+                    mFill = New FillFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorBackground1))
+                    mLine = New LineFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorText1), 0.75F)
+                    Body = New TextBody()
+                Case MsoShapeType.msoLine
+                    mFill = New FillFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorAccent1))
+                    mLine = New LineFormat(True, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorAccent1), 0.5F)
+                Case MsoShapeType.msoPicture
+                    mFill = New FillFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorBackground1))
+                    mLine = New LineFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorText1), 0.75F)
+                    mPictureFormat = New PictureFormat()
+                    LockAspectRatio = MsoTriState.msoTrue
+                Case MsoShapeType.msoGroup
+                    mFill = New FillFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorAccent1))
+                    mLine = New LineFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorAccent1), 0.75F)
+                    Items = New List(Of Shape)
+                Case Else
+                    mFill = New FillFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorBackground1))
+                    mLine = New LineFormat(False, OfficeTheme.Rgb(MsoThemeColorIndex.msoThemeColorText1), 0.75F)
+            End Select
+        End Sub
+
+        Public ReadOnly Property Application As Application
+            Get
+                Return mApp
+            End Get
+        End Property
+
+        Public Property Name As String
+
+        Public ReadOnly Property Id As Integer
+            Get
+                Return mId
+            End Get
+        End Property
+
+        Public ReadOnly Property [Type] As MsoShapeType
+            Get
+                Return mType
+            End Get
+        End Property
+
+        ''' <summary>The preset geometry; setting it resets the adjustments to the new geometry's own.</summary>
+        Public Property AutoShapeType As MsoAutoShapeType
+            Get
+                Return mAutoShapeType
+            End Get
+            Set(value As MsoAutoShapeType)
+                mAutoShapeType = value
+                mAdjustments = New Adjustments(value)
+            End Set
+        End Property
+
+        Public Property Visible As MsoTriState = MsoTriState.msoTrue
+
+        Public Property LockAspectRatio As MsoTriState = MsoTriState.msoFalse
+
+#Region "Geometry"
+        Public Property Left As Single
+            Get
+                If Items IsNot Nothing Then Return If(Items.Count = 0, 0, Items.Min(Function(s) s.Left))
+                Return mLeft
+            End Get
+            Set(value As Single)
+                If Items IsNot Nothing Then
+                    Dim dx As Single = value - Left
+                    For Each s As Shape In Items
+                        s.Left += dx
+                    Next
+                Else
+                    mLeft = value
+                End If
+            End Set
+        End Property
+
+        Public Property Top As Single
+            Get
+                If Items IsNot Nothing Then Return If(Items.Count = 0, 0, Items.Min(Function(s) s.Top))
+                Return mTop
+            End Get
+            Set(value As Single)
+                If Items IsNot Nothing Then
+                    Dim dy As Single = value - Top
+                    For Each s As Shape In Items
+                        s.Top += dy
+                    Next
+                Else
+                    mTop = value
+                End If
+            End Set
+        End Property
+
+        ''' <summary>The width; with LockAspectRatio on, the height follows in proportion.</summary>
+        Public Property Width As Single
+            Get
+                If Items IsNot Nothing Then Return If(Items.Count = 0, 0, Items.Max(Function(s) s.Left + s.Width) - Left)
+                Return mWidth
+            End Get
+            Set(value As Single)
+                Dim old As Single = Width
+                If Items IsNot Nothing Then
+                    If old = 0 Then Return
+                    Dim f As Single = value / old
+                    ScaleBox(f, If(LockAspectRatio = MsoTriState.msoTrue, f, 1), Left, Top)
+                Else
+                    If LockAspectRatio = MsoTriState.msoTrue AndAlso old <> 0 Then mHeight = mHeight * value / old
+                    mWidth = value
+                End If
+            End Set
+        End Property
+
+        ''' <summary>The height; with LockAspectRatio on, the width follows in proportion.</summary>
+        Public Property Height As Single
+            Get
+                If Items IsNot Nothing Then Return If(Items.Count = 0, 0, Items.Max(Function(s) s.Top + s.Height) - Top)
+                Return mHeight
+            End Get
+            Set(value As Single)
+                Dim old As Single = Height
+                If Items IsNot Nothing Then
+                    If old = 0 Then Return
+                    Dim f As Single = value / old
+                    ScaleBox(If(LockAspectRatio = MsoTriState.msoTrue, f, 1), f, Left, Top)
+                Else
+                    If LockAspectRatio = MsoTriState.msoTrue AndAlso old <> 0 Then mWidth = mWidth * value / old
+                    mHeight = value
+                End If
+            End Set
+        End Property
+
+        ''' <summary>Sets the box as it is, with no aspect-ratio lock.</summary>
+        Friend Sub SetBox(left As Single, top As Single, width As Single, height As Single)
+            mLeft = left
+            mTop = top
+            mWidth = width
+            mHeight = height
+        End Sub
+
+        ''' <summary>Scales the box (and a group's items) about the point (ox, oy), with no aspect-ratio lock.</summary>
+        Friend Sub ScaleBox(fx As Single, fy As Single, ox As Single, oy As Single)
+            If Items IsNot Nothing Then
+                For Each s As Shape In Items
+                    s.ScaleBox(fx, fy, ox, oy)
+                Next
+            Else
+                mLeft = ox + (mLeft - ox) * fx
+                mTop = oy + (mTop - oy) * fy
+                mWidth *= fx
+                mHeight *= fy
+            End If
+        End Sub
+
+        Public Property Rotation As Single
+            Get
+                Return mRotation
+            End Get
+            Set(value As Single)
+                mRotation = value Mod 360
+                If mRotation < 0 Then mRotation += 360
+            End Set
+        End Property
+
+        Public Sub IncrementRotation(Increment As Single)
+            Rotation = mRotation + Increment
+        End Sub
+
+        Public ReadOnly Property HorizontalFlip As MsoTriState
+            Get
+                Return mHorizontalFlip
+            End Get
+        End Property
+
+        Public ReadOnly Property VerticalFlip As MsoTriState
+            Get
+                Return mVerticalFlip
+            End Get
+        End Property
+
+        ''' <summary>Flips the shape; a group's items are mirrored inside the group's box.</summary>
+        Public Sub Flip(FlipCmd As MsoFlipCmd)
+            If Items IsNot Nothing Then
+                Dim l As Single = Left, t As Single = Top, w As Single = Width, h As Single = Height
+                For Each s As Shape In Items
+                    s.Flip(FlipCmd)
+                    If FlipCmd = MsoFlipCmd.msoFlipHorizontal Then
+                        s.Left = 2 * l + w - s.Left - s.Width
+                    Else
+                        s.Top = 2 * t + h - s.Top - s.Height
+                    End If
+                Next
+            End If
+            If FlipCmd = MsoFlipCmd.msoFlipHorizontal Then
+                mHorizontalFlip = If(mHorizontalFlip = MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoTrue)
+            Else
+                mVerticalFlip = If(mVerticalFlip = MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoTrue)
+            End If
+        End Sub
+
+        ''' <summary>Scales the height by Factor, of the current height or (pictures, RelativeToOriginalSize) of the picture's own.</summary>
+        Public Sub ScaleHeight(Factor As Single, RelativeToOriginalSize As MsoTriState, Optional fScale As MsoScaleFrom = MsoScaleFrom.msoScaleFromTopLeft)
+            Dim old As Single = Height
+            Dim base As Single = If(RelativeToOriginalSize <> MsoTriState.msoFalse AndAlso mType = MsoShapeType.msoPicture, mPictureHeight, old)
+            Dim target As Single = base * Factor
+            Dim oy As Single = Top + If(fScale = MsoScaleFrom.msoScaleFromMiddle, old / 2, If(fScale = MsoScaleFrom.msoScaleFromBottomRight, old, 0))
+            If old = 0 Then
+                If Items Is Nothing Then mHeight = target
+            Else
+                ScaleBox(1, target / old, Left, oy)
+            End If
+        End Sub
+
+        ''' <summary>Scales the width by Factor, of the current width or (pictures, RelativeToOriginalSize) of the picture's own.</summary>
+        Public Sub ScaleWidth(Factor As Single, RelativeToOriginalSize As MsoTriState, Optional fScale As MsoScaleFrom = MsoScaleFrom.msoScaleFromTopLeft)
+            Dim old As Single = Width
+            Dim base As Single = If(RelativeToOriginalSize <> MsoTriState.msoFalse AndAlso mType = MsoShapeType.msoPicture, mPictureWidth, old)
+            Dim target As Single = base * Factor
+            Dim ox As Single = Left + If(fScale = MsoScaleFrom.msoScaleFromMiddle, old / 2, If(fScale = MsoScaleFrom.msoScaleFromBottomRight, old, 0))
+            If old = 0 Then
+                If Items Is Nothing Then mWidth = target
+            Else
+                ScaleBox(target / old, 1, ox, Top)
+            End If
+        End Sub
+
+        ''' <summary>The list the shape sits in: its group's items or its slide's shapes.</summary>
+        Private Function OwnerList() As List(Of Shape)
+            If ParentGroupShape IsNot Nothing Then Return ParentGroupShape.Items
+            If Container IsNot Nothing Then Return Container.mItems
+            Return Nothing
+        End Function
+
+        Public Sub ZOrder(ZOrderCmd As MsoZOrderCmd)
+            Dim list As List(Of Shape) = OwnerList()
+            If list Is Nothing Then Return
+            Dim i As Integer = list.IndexOf(Me)
+            list.RemoveAt(i)
+            Select Case ZOrderCmd
+                Case MsoZOrderCmd.msoBringToFront, MsoZOrderCmd.msoBringInFrontOfText
+                    list.Add(Me)
+                Case MsoZOrderCmd.msoSendToBack, MsoZOrderCmd.msoSendBehindText
+                    list.Insert(0, Me)
+                Case MsoZOrderCmd.msoBringForward
+                    list.Insert(Math.Min(i + 1, list.Count), Me)
+                Case MsoZOrderCmd.msoSendBackward
+                    list.Insert(Math.Max(i - 1, 0), Me)
+            End Select
+        End Sub
+
+        ''' <summary>1-based position from the back.</summary>
+        Public ReadOnly Property ZOrderPosition As Integer
+            Get
+                Dim list As List(Of Shape) = OwnerList()
+                Return If(list Is Nothing, 0, list.IndexOf(Me) + 1)
+            End Get
+        End Property
+#End Region
+
+#Region "Text, table, group, formats"
+        Public ReadOnly Property HasTextFrame As MsoTriState
+            Get
+                Return If(Body IsNot Nothing, MsoTriState.msoTrue, MsoTriState.msoFalse)
+            End Get
+        End Property
+
+        Public ReadOnly Property TextFrame As TextFrame
+            Get
+                Return New TextFrame(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property TextFrame2 As Microsoft.Office.Core.TextFrame2
+            Get
+                Return New Microsoft.Office.Core.TextFrame2(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property HasTable As MsoTriState
+            Get
+                Return If(mTable IsNot Nothing, MsoTriState.msoTrue, MsoTriState.msoFalse)
+            End Get
+        End Property
+
+        Public ReadOnly Property Table As Table
+            Get
+                If mTable Is Nothing Then Throw Fail("Shape.Table : Invalid request.  This shape does not have a table.")
+                Return mTable
+            End Get
+        End Property
+
+        Public ReadOnly Property GroupItems As GroupShapes
+            Get
+                If Items Is Nothing Then Throw Fail("Shape.GroupItems : This member can only be accessed for a group.")
+                Return New GroupShapes(Items)
+            End Get
+        End Property
+
+        Public ReadOnly Property ParentGroup As Shape
+            Get
+                If ParentGroupShape Is Nothing Then Throw Fail("Shape.ParentGroup : This member can only be accessed for a shape inside a group.")
+                Return ParentGroupShape
+            End Get
+        End Property
+
+        Public ReadOnly Property Fill As FillFormat
+            Get
+                Return mFill
+            End Get
+        End Property
+
+        Public ReadOnly Property Line As LineFormat
+            Get
+                Return mLine
+            End Get
+        End Property
+
+        Public ReadOnly Property PictureFormat As PictureFormat
+            Get
+                If mPictureFormat Is Nothing Then Throw Fail("Shape.PictureFormat : This member can only be accessed for a picture.")
+                Return mPictureFormat
+            End Get
+        End Property
+
+        Public ReadOnly Property ConnectorFormat As ConnectorFormat
+            Get
+                Return mConnectorFormat
+            End Get
+        End Property
+
+        Public ReadOnly Property Adjustments As Adjustments
+            Get
+                Return mAdjustments
+            End Get
+        End Property
+
+        Public ReadOnly Property Tags As Tags
+            Get
+                Return mTags
+            End Get
+        End Property
+#End Region
+
+#Region "Actions"
+        ''' <summary>Selects the shape in the window showing its presentation (replacing the selection, or adding to it).</summary>
+        Public Sub [Select](Optional Replace As MsoTriState = MsoTriState.msoTrue)
+            Dim sld As Slide = Slide
+            Dim w As DocumentWindow = Nothing
+            If sld IsNot Nothing Then
+                w = mApp.Windows.mItems.FirstOrDefault(Function(x) x.Presentation Is sld.Presentation AndAlso x.Active = MsoTriState.msoTrue)
+                If w Is Nothing Then w = mApp.Windows.mItems.FirstOrDefault(Function(x) x.Presentation Is sld.Presentation)
+            End If
+            If w Is Nothing Then Throw Fail("Shape.Select : Invalid request.  To select a shape, its view must be active.")
+            w.Selection.SelectShapes({Me}, Replace <> MsoTriState.msoFalse)
+        End Sub
+
+        ''' <summary>Puts a copy of the shape on the application's clipboard.</summary>
+        Public Sub Copy()
+            mApp.Clipboard = New List(Of Shape) From {Clone()}
+        End Sub
+
+        Public Sub Delete()
+            Detach()
+        End Sub
+
+        ''' <summary>Takes a group apart: its items go back on the slide at the group's place.</summary>
+        Public Function Ungroup() As ShapeRange
+            If Items Is Nothing Then Throw Fail("Shape.Ungroup : This member can only be accessed for a group.")
+            Dim list As List(Of Shape) = OwnerList()
+            Dim at As Integer = list.IndexOf(Me)
+            Dim children As List(Of Shape) = Items.ToList()
+            Detach()
+            For Each s As Shape In children
+                s.ParentGroupShape = ParentGroupShape
+                s.Container = Container
+                list.Insert(at, s)
+                at += 1
+            Next
+            Items.Clear()
+            Return New ShapeRange(mApp, children)
+        End Function
+#End Region
+
+#Region "Stand-in plumbing"
+        ''' <summary>The slide the shape is on (Nothing when it is on a layout or the clipboard).</summary>
+        Friend ReadOnly Property Slide As Slide
+            Get
+                If ParentGroupShape IsNot Nothing Then Return ParentGroupShape.Slide
+                If Container IsNot Nothing Then Return Container.Slide
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>Takes the shape off its slide or out of its group, and out of every selection.</summary>
+        Friend Sub Detach()
+            Dim list As List(Of Shape) = OwnerList()
+            If list IsNot Nothing Then list.Remove(Me)
+            Dim parent As Shape = ParentGroupShape
+            mApp.ForgetShape(Me)
+            Container = Nothing
+            ParentGroupShape = Nothing
+            If parent IsNot Nothing AndAlso parent.Items.Count = 0 Then parent.Detach()
+        End Sub
+
+        ''' <summary>The first part of the names PowerPoint gives new shapes of this kind.</summary>
+        Friend Function BaseName() As String
+            Select Case mType
+                Case MsoShapeType.msoAutoShape : Return mAutoShapeType.ToString().Replace("msoShape", "")
+                Case MsoShapeType.msoTextBox : Return "TextBox"
+                Case MsoShapeType.msoLine : Return "Straight Connector"
+                Case MsoShapeType.msoPicture : Return "Picture"
+                Case MsoShapeType.msoTable : Return "Table"
+                Case MsoShapeType.msoGroup : Return "Group"
+                Case MsoShapeType.msoFreeform : Return "Freeform"
+                Case MsoShapeType.msoPlaceholder : Return If(IsTitle, "Title", "Placeholder")
+                Case Else : Return "Shape"
+            End Select
+        End Function
+
+        ''' <summary>A detached copy: geometry, formats, adjustments, tags, text, table and group items.</summary>
+        Friend Function Clone() As Shape
+            Dim c As New Shape(mApp, mType, mAutoShapeType)
+            c.SetBox(mLeft, mTop, mWidth, mHeight)
+            c.mRotation = mRotation
+            c.mHorizontalFlip = mHorizontalFlip
+            c.mVerticalFlip = mVerticalFlip
+            c.Name = Name
+            c.Visible = Visible
+            c.LockAspectRatio = LockAspectRatio
+            c.IsTitle = IsTitle
+            c.mFill = mFill.Clone()
+            c.mLine = mLine.Clone()
+            c.mAdjustments = mAdjustments.Clone()
+            c.mTags = mTags.Clone()
+            c.Body = If(Body Is Nothing, Nothing, Body.Clone())
+            c.mPictureWidth = mPictureWidth
+            c.mPictureHeight = mPictureHeight
+            If mPictureFormat IsNot Nothing Then c.mPictureFormat = mPictureFormat.Clone()
+            If mTable IsNot Nothing Then c.mTable = mTable.Clone(c)
+            If Items IsNot Nothing Then
+                For Each s As Shape In Items
+                    Dim child As Shape = s.Clone()
+                    child.ParentGroupShape = c
+                    c.Items.Add(child)
+                Next
+            End If
+            Return c
+        End Function
+
+        ''' <summary>Makes the shape a table of rows x columns empty cells.</summary>
+        Friend Sub MakeTable(rows As Integer, columns As Integer)
+            mTable = New Table(Me, rows, columns)
+        End Sub
+
+        ''' <summary>Records a picture's own size (for ScaleHeight/ScaleWidth relative to it, and its crop).</summary>
+        Friend Sub SetPictureSize(width As Single, height As Single)
+            mPictureWidth = width
+            mPictureHeight = height
+            mPictureFormat = New PictureFormat()
+            mPictureFormat.Crop.PictureWidth = width
+            mPictureFormat.Crop.PictureHeight = height
+        End Sub
+
+        ''' <summary>Unmarks the selected cells of a table.</summary>
+        Friend Sub ClearCellSelection()
+            If mTable IsNot Nothing Then mTable.ClearSelection()
+        End Sub
+#End Region
+    End Class
+
+    ''' <summary>The adjustment values of an autoshape (their number and defaults depend on its geometry).</summary>
+    Public Class Adjustments
+        Private ReadOnly mValues As List(Of Single)
+
+        Friend Sub New(kind As MsoAutoShapeType)
+            mValues = New List(Of Single)(DefaultsOf(kind))
+        End Sub
+
+        Private Sub New(values As List(Of Single))
+            mValues = values
+        End Sub
+
+        Private Shared Function DefaultsOf(kind As MsoAutoShapeType) As Single()
+            Select Case kind
+                Case MsoAutoShapeType.msoShapeRoundedRectangle, MsoAutoShapeType.msoShapeFoldedCorner,
+                     MsoAutoShapeType.msoShapePlaque, MsoAutoShapeType.msoShapeSnip1Rectangle, MsoAutoShapeType.msoShapeRound1Rectangle
+                    Return {0.16667F}
+                Case MsoAutoShapeType.msoShapeChevron, MsoAutoShapeType.msoShapePentagon, MsoAutoShapeType.msoShapeIsoscelesTriangle,
+                     MsoAutoShapeType.msoShapeMoon
+                    Return {0.5F}
+                Case MsoAutoShapeType.msoShapeTrapezoid, MsoAutoShapeType.msoShapeParallelogram, MsoAutoShapeType.msoShapeCan,
+                     MsoAutoShapeType.msoShapeCube, MsoAutoShapeType.msoShapeDonut, MsoAutoShapeType.msoShapeCross
+                    Return {0.25F}
+                Case MsoAutoShapeType.msoShapeBevel, MsoAutoShapeType.msoShapeFrame
+                    Return {0.125F}
+                Case MsoAutoShapeType.msoShapeOctagon
+                    Return {0.29289F}
+                Case MsoAutoShapeType.msoShapeHexagon
+                    Return {0.25F, 1.1547F}
+                Case MsoAutoShapeType.msoShapePie
+                    Return {0F, -90.0F}
+                Case MsoAutoShapeType.msoShapeArc
+                    Return {-90.0F, 0F}
+                Case MsoAutoShapeType.msoShapeBlockArc
+                    Return {180.0F, 0F, 0.25F}
+                Case MsoAutoShapeType.msoShapeRightArrow, MsoAutoShapeType.msoShapeLeftArrow, MsoAutoShapeType.msoShapeUpArrow,
+                     MsoAutoShapeType.msoShapeDownArrow, MsoAutoShapeType.msoShapeLeftRightArrow, MsoAutoShapeType.msoShapeUpDownArrow,
+                     MsoAutoShapeType.msoShapeCorner
+                    Return {0.5F, 0.5F}
+                Case MsoAutoShapeType.msoShapeRound2SameRectangle
+                    Return {0.16667F, 0F}
+                Case MsoAutoShapeType.msoShapeMathPlus, MsoAutoShapeType.msoShapeMathMinus, MsoAutoShapeType.msoShapeMathMultiply
+                    Return {0.2352F}
+                Case MsoAutoShapeType.msoShapeMathDivide
+                    Return {0.2352F, 0.0588F, 0.1176F}
+                Case MsoAutoShapeType.msoShapeMathEqual, MsoAutoShapeType.msoShapeMathNotEqual
+                    Return {0.2352F, 0.1176F}
+                Case Else
+                    Return {}
+            End Select
+        End Function
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return mValues.Count
+            End Get
+        End Property
+
+        Default Public Property Item(Index As Integer) As Single
+            Get
+                Return ItemAt(mValues, Index)
+            End Get
+            Set(value As Single)
+                ItemAt(mValues, Index)
+                mValues(Index - 1) = value
+            End Set
+        End Property
+
+        Friend Function Clone() As Adjustments
+            Return New Adjustments(mValues.ToList())
+        End Function
+    End Class
+
+    ''' <summary>Named string values kept on a shape (names are upper-cased, as PowerPoint does).</summary>
+    Public Class Tags
+        Private ReadOnly mNames As New List(Of String)
+        Private ReadOnly mValues As New List(Of String)
+
+        ''' <summary>Adds a tag, or replaces the value of a tag of that name.</summary>
+        Public Sub Add(Name As String, Value As String)
+            Dim key As String = Name.ToUpperInvariant()
+            Dim i As Integer = mNames.IndexOf(key)
+            If i >= 0 Then
+                mValues(i) = Value
+            Else
+                mNames.Add(key)
+                mValues.Add(Value)
+            End If
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return mNames.Count
+            End Get
+        End Property
+
+        Public Function Name(Index As Integer) As String
+            Return ItemAt(mNames, Index)
+        End Function
+
+        Public Function Value(Index As Integer) As String
+            Return ItemAt(mValues, Index)
+        End Function
+
+        Friend Function Clone() As Tags
+            Dim c As New Tags()
+            c.mNames.AddRange(mNames)
+            c.mValues.AddRange(mValues)
+            Return c
+        End Function
+    End Class
+
+    ''' <summary>A connector's ends. No shape is ever glued here, so disconnecting leaves nothing to undo.</summary>
+    Public Class ConnectorFormat
+        Public Sub BeginDisconnect()
+        End Sub
+
+        Public Sub EndDisconnect()
+        End Sub
+    End Class
+
+    ''' <summary>A picture's crop, brightness and contrast.</summary>
+    Public Class PictureFormat
+        Private mCrop As New Crop()
+
+        Public ReadOnly Property Crop As Crop
+            Get
+                Return mCrop
+            End Get
+        End Property
+
+        Public Property Brightness As Single = 0.5F
+        Public Property Contrast As Single = 0.5F
+
+        Friend Function Clone() As PictureFormat
+            Dim c As New PictureFormat()
+            c.mCrop.PictureWidth = mCrop.PictureWidth
+            c.mCrop.PictureHeight = mCrop.PictureHeight
+            c.Brightness = Brightness
+            c.Contrast = Contrast
+            Return c
+        End Function
+    End Class
+
+End Namespace
