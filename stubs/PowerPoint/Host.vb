@@ -348,7 +348,8 @@ Public Module Host
     End Sub
 
     ''' <summary>
-    ''' The onAction of a gallery, with the item's id (its item element's, or getItemID's) and index.
+    ''' The onAction of a gallery, with the item's id (its item element's, getItemID's, or one made up)
+    ''' and index.
     ''' </summary>
     Private Sub PickItem(id As String, index As Integer)
         Dim e As XElement = Element(id)
@@ -358,11 +359,14 @@ Public Module Host
         End If
         Dim control As New RibbonControl(id)
         Dim items As List(Of XElement) = e.Elements().Where(Function(x) x.Name.LocalName = "item").ToList()
-        Dim itemId As String = ""
+        Dim itemId As String
         If index < items.Count Then
             itemId = Attr(items(index), "id")
         ElseIf Attr(e, "getItemID") IsNot Nothing Then
             itemId = CStr(Callback(Attr(e, "getItemID"), control, index))
+        Else
+            ' an item without an id gets one made up by the host, as Office does
+            itemId = "__id" & index
         End If
         Console.WriteLine("gallery " & id & " " & index & " (" & itemId & "): " & Attr(e, "onAction"))
         Callback(Attr(e, "onAction"), control, itemId, index)
