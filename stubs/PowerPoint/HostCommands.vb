@@ -74,6 +74,9 @@ Public Module HostCommands
                 w.Selection.SelectSlides(slides)
                 Console.WriteLine("selected slides " & String.Join(", ", args.Skip(1)))
             Case "selectcells" : SelectCells(w, args)
+            Case "copy"
+                w.Selection.ShapeRange.Copy()
+                Console.WriteLine("copied " & String.Join(", ", w.Selection.ShapeRange.Cast(Of PowerPoint.Shape)().Select(Function(s) s.Name)))
             Case "deselect"
                 w.Selection.Unselect()
                 Console.WriteLine("deselected")
