@@ -345,6 +345,8 @@ Public Module Host
         End If
         Console.WriteLine("check " & id & " " & pressed.ToString().ToLowerInvariant() & ": " & Attr(e, "onAction"))
         Callback(Attr(e, "onAction"), New RibbonControl(id), pressed)
+        ' the box shows the click, as Office's does, until an invalidate asks getPressed again
+        If mStates.ContainsKey(id) Then mStates(id).Pressed = pressed
     End Sub
 
     ''' <summary>

@@ -138,7 +138,9 @@ Namespace Microsoft.Office.Interop.PowerPoint
                                     Optional compress As MsoPictureCompress = MsoPictureCompress.msoPictureCompressDocDefault) As Shape
             If Not System.IO.File.Exists(FileName) Then Throw Fail("The specified file wasn't found: " & FileName)
             Dim nativeW As Single, nativeH As Single
-            Using img As System.Drawing.Image = System.Drawing.Image.FromFile(FileName)
+            ' read through a stream: Mono's file API maps the Windows path, the image loader's own does not
+            Using stream As New System.IO.FileStream(FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read),
+                  img As System.Drawing.Image = System.Drawing.Image.FromStream(stream)
                 Dim dpiX As Single = If(img.HorizontalResolution > 0, img.HorizontalResolution, 96)
                 Dim dpiY As Single = If(img.VerticalResolution > 0, img.VerticalResolution, 96)
                 nativeW = img.Width * 72.0F / dpiX
