@@ -345,6 +345,8 @@ Public Module Host
         End If
         Console.WriteLine("check " & id & " " & pressed.ToString().ToLowerInvariant() & ": " & Attr(e, "onAction"))
         Callback(Attr(e, "onAction"), New RibbonControl(id), pressed)
+        ' Office shows the clicked state without asking getPressed again, until the control is invalidated
+        State(id).Pressed = pressed
     End Sub
 
     ''' <summary>

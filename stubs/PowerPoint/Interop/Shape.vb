@@ -527,13 +527,17 @@ Namespace Microsoft.Office.Interop.PowerPoint
     ''' <summary>The adjustment values of an autoshape (their number and defaults depend on its geometry).</summary>
     Public Class Adjustments
         Private ReadOnly mValues As List(Of Single)
+        ' how many of the first values are angles in degrees, read back in (-180, 180] as PowerPoint does
+        Private ReadOnly mAngles As Integer
 
         Friend Sub New(kind As MsoAutoShapeType)
             mValues = New List(Of Single)(DefaultsOf(kind))
+            If kind = MsoAutoShapeType.msoShapePie OrElse kind = MsoAutoShapeType.msoShapeArc OrElse kind = MsoAutoShapeType.msoShapeBlockArc Then mAngles = 2
         End Sub
 
-        Private Sub New(values As List(Of Single))
+        Private Sub New(values As List(Of Single), angles As Integer)
             mValues = values
+            mAngles = angles
         End Sub
 
         Private Shared Function DefaultsOf(kind As MsoAutoShapeType) As Single()
@@ -588,12 +592,17 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
             Set(value As Single)
                 ItemAt(mValues, Index)
+                If Index <= mAngles Then
+                    value = value Mod 360
+                    If value > 180 Then value -= 360
+                    If value <= -180 Then value += 360
+                End If
                 mValues(Index - 1) = value
             End Set
         End Property
 
         Friend Function Clone() As Adjustments
-            Return New Adjustments(mValues.ToList())
+            Return New Adjustments(mValues.ToList(), mAngles)
         End Function
     End Class
 
