@@ -6,6 +6,9 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class DrawnShapesJobsTests
 
+    ''' <summary>
+    ''' The host's command that picks an item of the usual-shapes gallery, less the item's index.
+    ''' </summary>
     Private Const Gallery As String = "gallery GalleryUsualShapesLarge "
 
     ''' <summary>
@@ -20,6 +23,9 @@ Public Class DrawnShapesJobsTests
         End Using
     End Function
 
+    ''' <summary>
+    ''' Dump lines, as the host prints them.
+    ''' </summary>
     Private Shared Function Lines(ParamArray parts As String()) As String
         Return String.Join(vbLf, parts)
     End Function
@@ -205,6 +211,9 @@ Public Class DrawnShapesJobsTests
         "line L1 100 100 300 100", "line L2 100 150 300 150", "set L2 fill FF0000",
         Gallery & 1, "set ""Group 15"" name M1", Gallery & 1, "set ""Group 18"" name M2", "set M2 left 700"}
 
+    ''' <summary>
+    ''' Selects the shape, clicks Select Similar and returns the selection line of the dump.
+    ''' </summary>
     Private Shared Function SelectSimilar(host As AddInHost, shape As String) As String
         Return Regex.Match(host.Run("select " & shape, "click SelectSimilarButton", "dump"), "selection: .*").Value
     End Function
