@@ -8,9 +8,9 @@ Public Class ShortCutsForm
     Friend WithEvents OkBtn As Button
 
     Public Sub New()
-        ShortcutsTB = New TextBox With {.Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Vertical,
+        ShortcutsTB = New TextBox With {.Name = "ShortcutsTB", .Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Vertical,
             .Location = New Point(12, 12), .Size = New Size(400, 260), .Text = My.Resources.shortcuts}
-        OkBtn = New Button With {.Text = "OK", .Location = New Point(337, 282), .Size = New Size(75, 25), .DialogResult = DialogResult.OK}
+        OkBtn = New Button With {.Name = "OkBtn", .Text = "OK", .Location = New Point(337, 282), .Size = New Size(75, 25), .DialogResult = DialogResult.OK}
         Text = "Keyboard shortcuts"
         ClientSize = New Size(424, 319)
         FormBorderStyle = FormBorderStyle.FixedDialog

@@ -29,7 +29,7 @@ Module Utils
     End Function
 
     Public Sub Wait(mSeconds As Double)
-        Sleep(mSeconds)
+        Threading.Thread.Sleep(CInt(mSeconds))
     End Sub
 
 End Module

@@ -161,6 +161,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
                     Dim f As Single = value / old
                     ScaleBox(f, If(LockAspectRatio = MsoTriState.msoTrue, f, 1), Left, Top)
                 Else
+                    If old <> 0 Then ScaleCrop(value / old, If(LockAspectRatio = MsoTriState.msoTrue, value / old, 1))
                     If LockAspectRatio = MsoTriState.msoTrue AndAlso old <> 0 Then mHeight = mHeight * value / old
                     mWidth = value
                 End If
@@ -180,6 +181,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
                     Dim f As Single = value / old
                     ScaleBox(If(LockAspectRatio = MsoTriState.msoTrue, f, 1), f, Left, Top)
                 Else
+                    If old <> 0 Then ScaleCrop(If(LockAspectRatio = MsoTriState.msoTrue, value / old, 1), value / old)
                     If LockAspectRatio = MsoTriState.msoTrue AndAlso old <> 0 Then mWidth = mWidth * value / old
                     mHeight = value
                 End If
@@ -205,7 +207,15 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 mTop = oy + (mTop - oy) * fy
                 mWidth *= fx
                 mHeight *= fy
+                ScaleCrop(fx, fy)
             End If
+        End Sub
+
+        ''' <summary>A picture's image is stretched with its frame, so what is cropped stays cropped in proportion.</summary>
+        Private Sub ScaleCrop(fx As Single, fy As Single)
+            If mPictureFormat Is Nothing Then Return
+            mPictureFormat.Crop.PictureWidth *= fx
+            mPictureFormat.Crop.PictureHeight *= fy
         End Sub
 
         Public Property Rotation As Single
