@@ -179,7 +179,7 @@ Public Class PositionJobsTests
             For Each s As String() In steps
                 Dim output As String = host.Run("key " & s(0), "dump")
                 Assert.Contains("key " & s(0) & ": blocked", output)
-                Assert.Equal({s(1), s(2), s(3)}, {"A", "B", "C"}.Select(Function(n) Box(output, n).Substring(0, Box(output, n).IndexOf(" W="))).ToArray())
+                Assert.Equal({s(1), s(2), s(3)}, {"A", "B", "C"}.Select(Function(n) Regex.Match(Box(output, n), "L=\S+ T=\S+").Value).ToArray())
             Next
         End Using
     End Sub
