@@ -35,6 +35,9 @@ Public Class ShapeTableJobsTests
         Return If(m.Success, m.Groups(1).Value, "")
     End Function
 
+    ''' <summary>
+    ''' A string of the add-in's resources, as its messages and cells show it.
+    ''' </summary>
     Private Shared Function Resource(name As String) As String
         Return New ResourceManager("FenroLix.Resources", GetType(ThisAddIn).Assembly).GetString(name)
     End Function
