@@ -68,7 +68,8 @@ Public NotInheritable Class AddInHost
 
     ''' <summary>
     ''' Queues the answer for the next dialog of that form type (<c>MessageBox</c> for a message
-    ''' box): settings such as <c>SpacingUpDown=5</c>, then the button to click.
+    ''' box, <c>OpenFileDialog</c> for a file dialog): settings such as <c>SpacingUpDown=5</c>, then
+    ''' the button to click; for a file dialog, the file's path.
     ''' </summary>
     Public Sub Answer(form As String, ParamArray settingsAndButton As String())
         Run("answer " & form & " " & String.Join(" ", settingsAndButton.Select(Function(s) """" & s & """")))

@@ -30,7 +30,8 @@ Public Module Host
     ' the XML's controls by id, in the XML's order, and what the ribbon last read from them
     Private mControls As Dictionary(Of String, XElement)
     Private ReadOnly mStates As New Dictionary(Of String, ControlState)
-    ' the queued dialog answers (FORM, then its settings and button), and the dialogs answered
+    ' the queued dialog answers (FORM, then its settings and button, or a file dialog's path), and
+    ' the dialogs answered
     Private ReadOnly mAnswers As New List(Of List(Of String))
     Private ReadOnly mAnswered As New Dictionary(Of Form, Integer)
     Private mTimer As Timer
@@ -417,7 +418,8 @@ Public Module Host
     ''' <summary>
     ''' On each timer tick (ticks arrive while a dialog's modal loop runs): answers the newest modal
     ''' form once, with the first answer queued for its type. A message box prints its text and is
-    ''' closed with the answer's button or its default one; a dialog without an answer is cancelled.
+    ''' closed with the answer's button or its default one; a file dialog with the answer's path; a
+    ''' dialog without an answer is cancelled.
     ''' </summary>
     Private Sub AnswerDialog(sender As Object, args As EventArgs)
         Dim form As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
@@ -445,6 +447,12 @@ Public Module Host
             ElseIf answer Is Nothing Then
                 Console.WriteLine("dialog: " & name & " (no answer)")
                 form.DialogResult = DialogResult.Cancel
+            ElseIf name.EndsWith("FileDialog") Then
+                ' A file dialog's controls have no names: its answer is the file's path, typed in its
+                ' file-name box before its Open (or Save) button is clicked.
+                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(PrivateField(form, "owner")), ComboBox).Text = answer(1)
+                Console.WriteLine("dialog: " & name & " answered with " & answer(1))
+                form.BeginInvoke(New Action(Sub() Press(form, form.AcceptButton)))
             Else
                 For Each setting As String In answer.Skip(1).Where(Function(a) a.Contains("="))
                     Dim parts As String() = setting.Split({"="c}, 2)
@@ -504,10 +512,12 @@ Public Module Host
     End Function
 
     ''' <summary>
-    ''' The form's class name; a message box (a private form class under Mono) is "MessageBox".
+    ''' The form's class name; a message box (a private form class under Mono) is "MessageBox", and
+    ''' a common dialog's form is named after its dialog (OpenFileDialog).
     ''' </summary>
     Private Function FormName(form As Form) As String
         If form.GetType().DeclaringType Is GetType(MessageBox) Then Return "MessageBox"
+        If form.GetType().DeclaringType Is GetType(CommonDialog) Then Return PrivateField(form, "owner").GetType().Name
         Return form.GetType().Name
     End Function
 
@@ -523,11 +533,13 @@ Public Module Host
 
     ''' <summary>
     ''' Sets a dialog's control: a NumericUpDown's value, a CheckBox's or RadioButton's state, a
-    ''' ComboBox's index or text, any other control's text.
+    ''' ComboBox's index or text, a TabControl's page (by its name), any other control's text.
     ''' </summary>
     Private Sub SetControl(form As Form, name As String, value As String)
         Dim target As Control = FindControl(form, name)
-        If TypeOf target Is NumericUpDown Then
+        If TypeOf target Is TabControl Then
+            DirectCast(target, TabControl).SelectedTab = DirectCast(FindControl(form, value), TabPage)
+        ElseIf TypeOf target Is NumericUpDown Then
             DirectCast(target, NumericUpDown).Value = Decimal.Parse(value, CultureInfo.InvariantCulture)
         ElseIf TypeOf target Is CheckBox Then
             DirectCast(target, CheckBox).Checked = Boolean.Parse(value)

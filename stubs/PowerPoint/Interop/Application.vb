@@ -202,6 +202,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Private ReadOnly mPageSetup As New PageSetup()
         Private ReadOnly mMaster As Master
         Private mFullName As String
+        Private mClosed As Boolean
         Friend mNextSlideNumber As Integer = 1
 
         Friend Sub New(app As Application, fullName As String)
@@ -241,8 +242,10 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
         End Property
 
-        ''' <summary>Closes the presentation and its windows, after raising PresentationClose.</summary>
+        ''' <summary>Closes the presentation and its windows, after raising PresentationClose; a presentation that is closing or closed fails.</summary>
         Public Sub Close()
+            If mClosed Then Throw Fail("Presentation.Close : Object does not exist.")
+            mClosed = True
             mApp.OnPresentationClose(Me)
             For Each w As DocumentWindow In mApp.Windows.mItems.ToList()
                 If w.Presentation Is Me Then mApp.CloseWindow(w)
