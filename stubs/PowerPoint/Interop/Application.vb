@@ -242,7 +242,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
         End Property
 
-        ''' <summary>Closes the presentation and its windows, after raising PresentationClose; a presentation that is closing or closed fails.</summary>
+        ''' <summary>Closes the presentation and its windows, after raising PresentationClose; closing it again fails.</summary>
         Public Sub Close()
             If mClosed Then Throw Fail("Presentation.Close : Object does not exist.")
             mClosed = True
