@@ -33,10 +33,10 @@ Public Class ParagraphStyleParameters
     End Sub
 
     Public Sub SaveToFile()
-        ' The folder is not created here; if it is missing, the write fails and the error is
-        ' ignored.
+        ' The folder is created when missing; any error in writing is ignored.
         Dim sIniFile As String = Environ("AppData") & "\Microsoft\AddIns\Lanreza"
         Try
+            Directory.CreateDirectory(sIniFile)
             ' Each line is a label, a colon and the value. On load, lines are split on the colon
             ' and labels must match exactly, so labels must stay identical and contain no colon.
             Using FileWriter As StreamWriter = New StreamWriter(Path.Combine(sIniFile, "bullets.txt"), False)

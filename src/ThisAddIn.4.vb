@@ -386,10 +386,10 @@ Partial Public NotInheritable Class ThisAddIn
                     lIndentLevelStep = 0
                 Next
 
-                For Each lTextRange In .Item(1).TextFrame2.TextRange.Characters
+                For Each lTextRange In .Item(1).TextFrame2.TextRange.Paragraphs
                     ' Level-1 text without a visible bullet counts as level 0, which sets plain
                     ' paragraphs apart from first-level bullets; the split loop below uses the
-                    ' same mapping. Counts are per character, not per paragraph.
+                    ' same mapping. Counts are per paragraph, as the dialog's box count needs.
                     If lTextRange.ParagraphFormat.IndentLevel = 1 AndAlso
                         lTextRange.ParagraphFormat.Bullet.Visible = Core.MsoTriState.msoFalse Then
                         lIndentLevel = 0
@@ -413,9 +413,9 @@ Partial Public NotInheritable Class ThisAddIn
 
                     Dim lSlide As PPT.Slide = CType(lDocWindow.View.Slide, PPT.Slide)
 
-                    ' A block runs from lStart up to, but not including, the next character whose
-                    ' level is at or below the level chosen in the dialog. Only deeper characters
-                    ' join it, and the next block starts where this one stopped.
+                    ' A block runs from lStart up to, but not including, the start of the next
+                    ' paragraph whose level is at or below the level chosen in the dialog. Only
+                    ' deeper paragraphs join it, and the next block starts where this one stopped.
                     While lStart <= .Item(1).TextFrame2.TextRange.Characters.Count
                         lNext = lStart + 1
                         While lNext <= .Item(1).TextFrame2.TextRange.Characters.Count
@@ -425,7 +425,7 @@ Partial Public NotInheritable Class ThisAddIn
                             Else
                                 lIndentLevelEnd = .Item(1).TextFrame2.TextRange.Characters(lNext).ParagraphFormat.IndentLevel
                             End If
-                            If lIndentLevelEnd <= lIndentLevel Then Exit While
+                            If lIndentLevelEnd <= lIndentLevel AndAlso .Item(1).TextFrame2.TextRange.Characters(lNext - 1).Text = vbCr Then Exit While
                             lNext += 1
                         End While
 
@@ -442,8 +442,9 @@ Partial Public NotInheritable Class ThisAddIn
                         End With
 
                         ' Copy and Paste go through the clipboard, so the text keeps its
-                        ' formatting and the clipboard's previous content is replaced.
-                        .Item(1).TextFrame2.TextRange.Characters(lStart, lNext - lStart).Copy()
+                        ' formatting and the clipboard's previous content is replaced. The paragraph
+                        ' mark before the next block is left out, so no box ends with an empty line.
+                        .Item(1).TextFrame2.TextRange.Characters(lStart, lNext - lStart - If(lNext <= .Item(1).TextFrame2.TextRange.Characters.Count, 1, 0)).Copy()
                         lShapeOfMy.TextFrame2.TextRange.Paste()
                         lShapeOfMy.TextFrame2.VerticalAnchor = Core.MsoVerticalAnchor.msoAnchorTop
 

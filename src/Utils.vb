@@ -29,7 +29,8 @@ Module Utils
     End Function
 
     Public Sub Wait(mSeconds As Double)
-        Sleep(mSeconds)
+        ' The framework's own sleep, in milliseconds as kernel32's, which only Windows has.
+        Threading.Thread.Sleep(CInt(mSeconds))
     End Sub
 
 End Module

@@ -82,6 +82,10 @@ Public Module Host
     ''' (whose onLoad gets the ribbon handle), then started. Returns the add-in object.
     ''' </summary>
     Public Function Start(addinPath As String) As Object
+        ' Windows gives each program the user's application-data folder as APPDATA, a name read in any case.
+        For Each name As String In {"APPDATA", "AppData"}
+            If String.IsNullOrEmpty(Environment.GetEnvironmentVariable(name)) Then Environment.SetEnvironmentVariable(name, Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData))
+        Next
         mTimer = New Timer With {.Interval = 100}
         AddHandler mTimer.Tick, AddressOf AnswerDialog
         mTimer.Start()

@@ -255,6 +255,7 @@ Public Module HostCommands
                 For c As Integer = 1 To t.Columns.Count
                     Dim cell As PowerPoint.Cell = t.Cell(r, c)
                     Console.WriteLine(inner & "cell " & r & "," & c & " " & Quote(cell.Shape.TextFrame2.TextRange.Text) & If(cell.Selected, " selected", ""))
+                    DumpText(cell.Shape, inner & "    ")
                 Next
             Next
         End If
@@ -267,13 +268,20 @@ Public Module HostCommands
         End If
     End Sub
 
-    ''' <summary>The text frame's settings (when not the defaults) and each paragraph: level, bullet, text with **bold** marked.</summary>
+    ''' <summary>
+    ''' The text frame's settings (when not the defaults) and each paragraph: level, bullet, language,
+    ''' text with **bold** marked, then, when set, its spacing before/after, indents left/first line,
+    ''' a bullet character other than the default one, and its runs of coloured characters.
+    ''' </summary>
     Private Sub DumpText(shp As PowerPoint.Shape, indent As String)
         Dim frame As TextFrame2 = shp.TextFrame2
         Dim range As TextRange2 = frame.TextRange
         Dim settings As String = ""
         If frame.AutoSize <> MsoAutoSize.msoAutoSizeNone Then settings &= " autosize=" & frame.AutoSize.ToString().Replace("msoAutoSize", "")
         If frame.VerticalAnchor <> MsoVerticalAnchor.msoAnchorTop Then settings &= " anchor=" & frame.VerticalAnchor.ToString().Replace("msoAnchor", "")
+        If frame.MarginLeft <> 7.2F OrElse frame.MarginTop <> 3.6F OrElse frame.MarginRight <> 7.2F OrElse frame.MarginBottom <> 3.6F Then
+            settings &= " margins=" & Num(frame.MarginLeft) & "/" & Num(frame.MarginTop) & "/" & Num(frame.MarginRight) & "/" & Num(frame.MarginBottom)
+        End If
         If range.Text.Length = 0 AndAlso settings = "" Then Return
         If settings <> "" Then Console.WriteLine(indent & "text:" & settings)
         If range.Text.Length = 0 Then Return
@@ -281,9 +289,17 @@ Public Module HostCommands
             Dim para As TextRange2 = range.Paragraphs(p)
             Dim marked As New StringBuilder()
             Dim bold As Boolean = False
+            ' the runs of coloured characters, as RRGGBB@first-last (positions in the paragraph)
+            Dim colors As New List(Of String)
+            Dim runStart As Integer = 1
             Dim chars As TextRange2 = para.Characters
             For c As Integer = 1 To chars.Count
                 Dim ch As TextRange2 = para.Characters(c, 1)
+                Dim rgb As Integer = ch.Font.Fill.ForeColor.RGB
+                If c = chars.Count OrElse para.Characters(c + 1, 1).Font.Fill.ForeColor.RGB <> rgb Then
+                    If rgb <> 0 Then colors.Add(ToHex(rgb) & "@" & runStart & "-" & c)
+                    runStart = c + 1
+                End If
                 If ch.Text = vbCr Then Continue For
                 Dim b As Boolean = (ch.Font.Bold = MsoTriState.msoTrue)
                 If b <> bold Then marked.Append("**")
@@ -292,10 +308,15 @@ Public Module HostCommands
             Next
             If bold Then marked.Append("**")
             Dim lang As MsoLanguageID = para.LanguageID
+            Dim fmt As ParagraphFormat2 = para.ParagraphFormat
             Console.WriteLine(indent & "p" & p & " lvl" & para.ParagraphFormat.IndentLevel &
                               If(para.ParagraphFormat.Bullet.Visible = MsoTriState.msoTrue, " bullet", "") &
                               If(lang <> MsoLanguageID.msoLanguageIDEnglishUS, " lang=" & lang.ToString().Replace("msoLanguageID", ""), "") &
-                              " """ & marked.ToString() & """")
+                              " """ & marked.ToString() & """" &
+                              If(fmt.SpaceBefore <> 0 OrElse fmt.SpaceAfter <> 0, " space=" & Num(fmt.SpaceBefore) & "/" & Num(fmt.SpaceAfter), "") &
+                              If(fmt.LeftIndent <> 0 OrElse fmt.FirstLineIndent <> 0, " indent=" & Num(fmt.LeftIndent) & "/" & Num(fmt.FirstLineIndent), "") &
+                              If(fmt.Bullet.Visible = MsoTriState.msoTrue AndAlso fmt.Bullet.Character <> 8226, " char=" & ChrW(fmt.Bullet.Character), "") &
+                              If(colors.Count > 0, " color=" & String.Join(",", colors), ""))
         Next
     End Sub
 
