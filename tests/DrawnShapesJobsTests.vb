@@ -36,7 +36,7 @@ Public Class DrawnShapesJobsTests
     Public Sub StickyNoteIsAYellowFoldedCornerCentredAndSelected()
         Dim dump As String = Draw(0)
         Assert.Contains("  1 autoshape FoldedCorner L=405 T=252 W=150 H=", dump)
-        Assert.Contains("fill=FFFF00 line=none" & vbLf & "      adj: 0.17" & vbLf & "      text: autosize=ShapeToFitText" & vbLf, dump)
+        Assert.Contains("fill=FFFF00 line=none" & vbLf & "      adj: 0.17" & vbLf & "      text: autosize=ShapeToFitText margins=2.8/2.8/2.8/2.8" & vbLf, dump)
         Assert.Matches("selection: shapes ""FoldedCorner \d+""", dump)
     End Sub
 
@@ -92,7 +92,7 @@ Public Class DrawnShapesJobsTests
     <Fact>
     Public Sub TrackerBubbleIsAGradientDiscReadingA1()
         Assert.Contains(Lines("  1 autoshape Oval L=470 T=260 W=20 H=20 fill=4472C4(Accent1)/gradient DiagonalUp line=none",
-                              "      text: anchor=Middle",
+                              "      text: anchor=Middle margins=0/0/0/0",
                               "      p1 lvl1 ""A1""",
                               "selection: none"), Draw(10))
     End Sub

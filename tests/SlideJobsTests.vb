@@ -34,7 +34,7 @@ Public Class SlideJobsTests
             Dim box As String = SlideDump(host.Run("dump"), 4)
             Assert.Matches("autoshape Rectangle L=80 T=[\d.]+ W=800 ", box)
             ' every title is followed by a line break, so the last paragraph is empty
-            Assert.Matches("p1 lvl1 bullet ""First topic""\n\s+p2 lvl1 bullet ""Second topic""\n\s+p3 lvl1 bullet """"", box)
+            Assert.Matches("p1 lvl1 bullet ""First topic""[^\n]*\n\s+p2 lvl1 bullet ""Second topic""[^\n]*\n\s+p3 lvl1 bullet """"", box)
         End Using
     End Sub
 
@@ -43,7 +43,7 @@ Public Class SlideJobsTests
         Using host As New AddInHost()
             host.Run("slide blank", "slide title", "title ""   """, "click TitlesToBulletsButtonLarge")
             Dim box As String = SlideDump(host.Run("dump"), 3)
-            Assert.Matches("p1 lvl1 bullet ""There are no titles in this presentation.""\n\s+p2 lvl1 bullet ""Make sure to use PowerPoint's 'title' placeholders.""", box)
+            Assert.Matches("p1 lvl1 bullet ""There are no titles in this presentation.""[^\n]*\n\s+p2 lvl1 bullet ""Make sure to use PowerPoint's 'title' placeholders.""", box)
         End Using
     End Sub
 
@@ -56,7 +56,7 @@ Public Class SlideJobsTests
             Dim dump As String = host.Run("dump")
             Assert.Equal({"Alpha", "Beta"}, Titles(dump))
             ' the body sits under the title, as wide, one level up
-            Assert.Matches("autoshape Rectangle L=66 T=143 W=828 .*\n.*\n\s+p1 lvl1 bullet ""alpha one""\n\s+p2 lvl2 bullet ""alpha deep""", SlideDump(dump, 2))
+            Assert.Matches("autoshape Rectangle L=66 T=143 W=828 .*\n.*\n\s+p1 lvl1 bullet ""alpha one""[^\n]*\n\s+p2 lvl2 bullet ""alpha deep""", SlideDump(dump, 2))
             Assert.DoesNotContain("Rectangle", SlideDump(dump, 3))
             Assert.Matches("p3 lvl3 bullet ""alpha deep""", SlideDump(dump, 1))
         End Using
