@@ -6,16 +6,17 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Starts the host (PowerPoint's stand-in) in-process with the add-in, on a thread of its own that
-''' runs every command (Windows Forms keeps a window to the thread that made it), and returns what
+''' Starts the host (PowerPoint's stand-in) in-process with the add-in, on the one thread that runs
+''' every command of every host (Windows Forms keeps a window to the thread that made it, and under
+''' Mono sends the continuations of awaits to the first thread that made one), and returns what
 ''' the commands printed. Its setup gives the add-in's user data a new temporary folder and, unless
 ''' the test asks for no licence, first writes the licence cache there and waits for access.
 ''' </summary>
 Public NotInheritable Class AddInHost
     Implements IDisposable
 
-    Private ReadOnly mWork As New BlockingCollection(Of Action)
-    Private ReadOnly mThread As Thread
+    Private Shared ReadOnly mWork As New BlockingCollection(Of Action)
+    Private Shared ReadOnly mThread As Thread = StartThread()
     Private ReadOnly mConfigFolder As String
     Private ReadOnly mPreviousConfigHome As String
     Private ReadOnly mAddIn As ThisAddIn
@@ -27,9 +28,6 @@ Public NotInheritable Class AddInHost
         Directory.CreateDirectory(mConfigFolder)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", mConfigFolder)
         If licensed AndAlso Not LicenceCache.Write() Then Throw New InvalidOperationException("The licence cache could not be written")
-        mThread = New Thread(AddressOf Work) With {.IsBackground = True}
-        mThread.SetApartmentState(ApartmentState.STA)
-        mThread.Start()
         Dim addInPath As String = GetType(ThisAddIn).Assembly.Location
         Dim addIn As ThisAddIn = Nothing
         mStartOutput = Capture(Sub() addIn = DirectCast(Host.Start(addInPath), ThisAddIn))
@@ -89,12 +87,10 @@ Public NotInheritable Class AddInHost
     End Sub
 
     ''' <summary>
-    ''' Closes the add-in, ends the host's thread and removes the temporary user-data folder.
+    ''' Closes the add-in and removes the temporary user-data folder.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Capture(Sub() Host.Stop())
-        mWork.CompleteAdding()
-        mThread.Join(TimeSpan.FromSeconds(30))
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", mPreviousConfigHome)
         Try
             Directory.Delete(mConfigFolder, True)
@@ -103,7 +99,14 @@ Public NotInheritable Class AddInHost
         End Try
     End Sub
 
-    Private Sub Work()
+    Private Shared Function StartThread() As Thread
+        Dim thread As New Thread(AddressOf Work) With {.IsBackground = True}
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.Start()
+        Return thread
+    End Function
+
+    Private Shared Sub Work()
         For Each action As Action In mWork.GetConsumingEnumerable()
             action()
         Next

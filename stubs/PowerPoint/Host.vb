@@ -33,6 +33,8 @@ Public Module Host
     ' the queued dialog answers (FORM, then its settings and button), and the dialogs answered
     Private ReadOnly mAnswers As New List(Of List(Of String))
     Private ReadOnly mAnswered As New Dictionary(Of Form, Integer)
+    ' the answered dialogs to close with their close box, as the user closes a dialog without an OK button
+    Private ReadOnly mClosing As New HashSet(Of Form)
     Private mTimer As Timer
 
     ''' <summary>
@@ -114,6 +116,7 @@ Public Module Host
         mStates.Clear()
         mAnswers.Clear()
         mAnswered.Clear()
+        mClosing.Clear()
     End Sub
 
     ''' <summary>
@@ -345,6 +348,8 @@ Public Module Host
         End If
         Console.WriteLine("check " & id & " " & pressed.ToString().ToLowerInvariant() & ": " & Attr(e, "onAction"))
         Callback(Attr(e, "onAction"), New RibbonControl(id), pressed)
+        ' the box shows the state the user clicked, until the add-in invalidates it
+        mStates(id).Pressed = pressed
     End Sub
 
     ''' <summary>
@@ -418,13 +423,18 @@ Public Module Host
     ''' On each timer tick (ticks arrive while a dialog's modal loop runs): answers the newest modal
     ''' form once, with the first answer queued for its type. A message box prints its text and is
     ''' closed with the answer's button or its default one; a dialog without an answer is cancelled.
+    ''' An answer ending in <c>close</c> leaves the dialog open 3 s after its button, then prints
+    ''' what the dialog shows and closes it with its close box.
     ''' </summary>
     Private Sub AnswerDialog(sender As Object, args As EventArgs)
         Dim form As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
         If form Is Nothing Then Return
         If mAnswered.ContainsKey(form) Then
             mAnswered(form) += 1
-            If mAnswered(form) = 50 Then
+            If mAnswered(form) = 30 AndAlso mClosing.Contains(form) Then
+                PrintDialog(form)
+                form.Close()
+            ElseIf mAnswered(form) = 50 Then
                 Console.WriteLine("error: " & FormName(form) & " still open after its answer; cancelled")
                 form.DialogResult = DialogResult.Cancel
             End If
@@ -450,8 +460,12 @@ Public Module Host
                     Dim parts As String() = setting.Split({"="c}, 2)
                     SetControl(form, parts(0), parts(1))
                 Next
-                Dim button As String = answer.Skip(1).LastOrDefault(Function(a) Not a.Contains("="))
+                Dim button As String = answer.Skip(1).LastOrDefault(Function(a) Not a.Contains("=") AndAlso a <> "close")
                 Console.WriteLine("dialog: " & name & " answered" & If(button Is Nothing, "", " with " & button))
+                If answer.Last() = "close" Then
+                    mClosing.Add(form)
+                    If button Is Nothing Then Return
+                End If
                 Dim target As IButtonControl = If(button Is Nothing, form.AcceptButton, DirectCast(FindControl(form, button), IButtonControl))
                 ' Clicked once this tick is over: the timer does not tick again while its handler runs,
                 ' and the click may open another dialog that needs answering.
@@ -461,6 +475,17 @@ Public Module Host
             PrintError(ex)
             form.DialogResult = DialogResult.Cancel
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Prints the text of each label and text box of the dialog, on any of its tabs.
+    ''' </summary>
+    Private Sub PrintDialog(parent As Control)
+        If TypeOf parent Is Form Then Console.WriteLine("dialog: " & FormName(DirectCast(parent, Form)) & " shows")
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Label OrElse TypeOf c Is TextBoxBase Then Console.WriteLine("  " & c.Name & ": " & Escape(c.Text))
+            PrintDialog(c)
+        Next
     End Sub
 
     ''' <summary>
@@ -523,7 +548,7 @@ Public Module Host
 
     ''' <summary>
     ''' Sets a dialog's control: a NumericUpDown's value, a CheckBox's or RadioButton's state, a
-    ''' ComboBox's index or text, any other control's text.
+    ''' TabControl's tab (its index), a ComboBox's index or text, any other control's text.
     ''' </summary>
     Private Sub SetControl(form As Form, name As String, value As String)
         Dim target As Control = FindControl(form, name)
@@ -533,6 +558,8 @@ Public Module Host
             DirectCast(target, CheckBox).Checked = Boolean.Parse(value)
         ElseIf TypeOf target Is RadioButton Then
             DirectCast(target, RadioButton).Checked = Boolean.Parse(value)
+        ElseIf TypeOf target Is TabControl Then
+            DirectCast(target, TabControl).SelectedIndex = Integer.Parse(value, CultureInfo.InvariantCulture)
         ElseIf TypeOf target Is ComboBox Then
             Dim combo As ComboBox = DirectCast(target, ComboBox)
             Dim index As Integer
