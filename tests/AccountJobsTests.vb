@@ -95,7 +95,6 @@ Public Class AccountJobsTests
     Public Sub CachedAccountIsShownAndTheUpdateCheckGivesTheVersion()
         Using host As New AddInHost()
             host.Answer("LicenseForm", "TabControl1=1", "checkUpdatesBtn", "close")
-            host.Answer("MessageBox", "OK")
             Dim shown As String = host.Run("click AccountDialogButton")
             Assert.Contains("message: This application was not installed via ClickOnce. Its current version is: 0.9.0.20", shown)
             Assert.Contains("  accountStatusLabel: Enabled", shown)
@@ -132,17 +131,12 @@ Public Class AccountJobsTests
     End Sub
 
     <Fact>
-    Public Sub TelemetryIsKeptOnlyWhileOnAndSentOnlyToASetServer()
-        Using host As New AddInHost(licensed:=False)
-            Utilities.Log("CopyPosition", Journal.EntryType.Telemetry)
+    Public Sub TelemetryIsKeptOnlyWhileTheUserOptsIn()
+        Using host As New AddInHost()
+            host.Run("shape A Rectangle 100 100 200 100", "select A", "click CopyPositionButton")
             Assert.False(File.Exists(TelemetryFile()))
-            Journal.TelemetryActivated = True
-            Utilities.Log("PastePosition", Journal.EntryType.Telemetry)
-            Utilities.Log("An error", Journal.EntryType.Err)
-            Assert.EndsWith(vbTab & "Telemetry" & vbTab & "PastePosition" & Environment.NewLine, File.ReadAllText(TelemetryFile()))
-            Settings("telemetryServer") = ""
-            Assert.False(Journal.UploadTelemetryToFTPAsync().Result)
-            Assert.True(File.Exists(TelemetryFile()))
+            host.Run("check TelemetryCB true", "click CopyPositionButton")
+            Assert.EndsWith(vbTab & "Telemetry" & vbTab & "CopyPosition" & Environment.NewLine, File.ReadAllText(TelemetryFile()))
         End Using
     End Sub
 

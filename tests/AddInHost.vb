@@ -20,7 +20,6 @@ Public NotInheritable Class AddInHost
     Private ReadOnly mConfigFolder As String
     Private ReadOnly mPreviousConfigHome As String
     Private ReadOnly mAddIn As ThisAddIn
-    Private ReadOnly mStartOutput As String
 
     Public Sub New(Optional licensed As Boolean = True)
         mPreviousConfigHome = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
@@ -30,7 +29,7 @@ Public NotInheritable Class AddInHost
         If licensed AndAlso Not LicenceCache.Write() Then Throw New InvalidOperationException("The licence cache could not be written")
         Dim addInPath As String = GetType(ThisAddIn).Assembly.Location
         Dim addIn As ThisAddIn = Nothing
-        mStartOutput = Capture(Sub() addIn = DirectCast(Host.Start(addInPath), ThisAddIn))
+        Capture(Sub() addIn = DirectCast(Host.Start(addInPath), ThisAddIn))
         mAddIn = addIn
         If licensed Then WaitForAccess()
     End Sub
@@ -41,15 +40,6 @@ Public NotInheritable Class AddInHost
     Public ReadOnly Property AddIn As ThisAddIn
         Get
             Return mAddIn
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' What the host printed while starting the add-in.
-    ''' </summary>
-    Public ReadOnly Property StartOutput As String
-        Get
-            Return mStartOutput
         End Get
     End Property
 

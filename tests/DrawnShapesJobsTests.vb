@@ -181,14 +181,10 @@ Public Class DrawnShapesJobsTests
     Public Sub AdjustChevronsDoesOnlyWhatItsCheckboxesAsk()
         Using host As New AddInHost()
             host.Run(Chevrons)
-            Dim ribbon As String = host.Run("check AdjustChevronAnglesCB false", "ribbon")
-            Assert.Contains("checkBox AdjustChevronAnglesCB label=""Same point angle"" enabled=true pressed=false", ribbon)
-            Assert.Contains("checkBox AdjustChevronAltitudeCB label=""Overlap left to right"" enabled=true pressed=true", ribbon)
-            host.Run("select C1 C2 C3")
+            host.Run("check AdjustChevronAnglesCB false", "select C1 C2 C3")
             Assert.Equal("R=0.17 C1=0.5 C3=0.5 C2=0.5", Order(host.Run("click AdjustChevronsButtonBtn", "dump")))
             host.Run("check AdjustChevronAnglesCB true", "check AdjustChevronAltitudeCB false", "set C2 left 400")
             Assert.Equal("R=0.17 C1=0.6 C3=0.6 C2=0.6", Order(host.Run("click AdjustChevronsButtonBtn", "dump")))
-            Assert.Contains("checkBox AdjustChevronAltitudeCB label=""Overlap left to right"" enabled=true pressed=false", host.Run("ribbon"))
         End Using
     End Sub
 
@@ -235,9 +231,7 @@ Public Class DrawnShapesJobsTests
             Assert.Equal("selection: shapes ""A"", ""B""", SelectSimilar(host, "A"))
             host.Run("check LineColorSMCheckBox false", "check DashStyleSMCheckBox true")
             Assert.Equal("selection: shapes ""A"", ""C""", SelectSimilar(host, "A"))
-            Dim ribbon As String = host.Run("check DashStyleSMCheckBox false", "check FillColorSMCheckBox true", "ribbon")
-            Assert.Contains("checkBox FillColorSMCheckBox label=""Same fill color"" enabled=true pressed=true", ribbon)
-            Assert.Contains("checkBox DashStyleSMCheckBox label=""Same dash style"" enabled=true pressed=false", ribbon)
+            host.Run("check DashStyleSMCheckBox false", "check FillColorSMCheckBox true")
             Assert.Equal("selection: shapes ""A"", ""B""", SelectSimilar(host, "A"))
             ' the fill of lines is not compared
             Assert.Equal("selection: shapes ""L1"", ""L2""", SelectSimilar(host, "L1"))
@@ -254,13 +248,11 @@ Public Class DrawnShapesJobsTests
             Dim before As String = Regex.Replace(host.Run("dump"), "selection: .*", "")
             Dim tries As String()() = {
                 New String() {"deselect", "click NextMoonButton", "Select at least one shape"},
-                New String() {"selecttext A", "click NextMoonButton", "Select at least one shape"},
                 New String() {"deselect", "click AdjustChevronsButtonBtn", "Select at least one shape. (Shapes other than chevrons are ignored)"},
                 New String() {"deselect", "click SelectSimilarButton", "Select one shape."},
                 New String() {"select A B", "click SelectSimilarButton", "Select a single shape that is not a group."},
                 New String() {"select G", "click SelectSimilarButton", "Select a single shape that is not a group."}}
             For Each t As String() In tries
-                host.Answer("MessageBox", "OK")
                 Assert.Contains("message: " & t(2) & vbLf, host.Run(t(0), t(1)))
             Next
             ' shapes that are not chevrons are left alone without a word

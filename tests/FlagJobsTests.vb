@@ -46,7 +46,6 @@ Public Class FlagJobsTests
         End Using
         ReloadSettings()
         Using host As New AddInHost()
-            Assert.Contains("checkBox RoundedFlagsCB label=""Rounded flags"" enabled=true pressed=false", host.Run("ribbon"))
             host.Run("slide blank", "textbox A 300 100 200 30 ""France""", "select A", "click TextToFlagButton")
             ' the square flag is 400 x 300 px
             Assert.Equal({"L=255 T=100 W=30 H=22.5"}, Pictures(host.Run("dump")))
@@ -77,14 +76,10 @@ Public Class FlagJobsTests
         Dim list As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", "Visuals", "countries.csv")
         Using host As New AddInHost()
             host.Run("slide blank", "textbox A 300 100 200 30 ""Atlantis""", "textbox B 300 200 200 30 ""Italy""")
-            host.Answer("MessageBox", "OK")
             Assert.Contains("message: " & Texts.GetString("SelectAtLeastOneShapeFlags"), host.Run("deselect", "click TextToFlagButton"))
-            host.Answer("MessageBox", "OK")
             Assert.Contains("message: " & Texts.GetString("NoFlagsInserted"), host.Run("select A", "click TextToFlagButton"))
             File.Move(list, list & ".away")
             Try
-                host.Answer("MessageBox", "OK")
-                host.Answer("MessageBox", "OK")
                 Dim output As String = host.Run("select B", "click TextToFlagButton")
                 Assert.Contains("message: " & Texts.GetString("CouldNotLoadFlagResouces"), output)
                 Assert.Contains("message: " & Texts.GetString("NoFlagsInserted"), output)

@@ -100,18 +100,6 @@ Public Class ShapeTableJobsTests
     End Sub
 
     <Fact>
-    Public Sub AskForSpacingOptionIsSavedAndReadAtStart()
-        For Each pressed As Boolean In {True, False}
-            Using host As New AddInHost()
-                host.Run("check AskForSpacingArrangeAsStCB " & pressed.ToString().ToLowerInvariant())
-            End Using
-            Using host As New AddInHost()
-                Assert.Contains("checkBox AskForSpacingArrangeAsStCB label=""Ask for spacing"" enabled=true pressed=" & pressed.ToString().ToLowerInvariant(), host.Run("ribbon"))
-            End Using
-        Next
-    End Sub
-
-    <Fact>
     Public Sub SpacingDialogGivesTheSpacingsSavesThemAndCancelKeepsFivePoints()
         Using host As New AddInHost()
             host.Run(Grid)

@@ -120,7 +120,6 @@ Public Class SlideJobsTests
             host.Run("shape Logo Oval 800 20 60 40", "slide blank", "shape Logo2 Oval 800 20 60 40",
                      "slide blank", "shape Logo3 Oval 805 28 60 40", "goto 1", "select Logo", "click EarmarkForDeletionButtonLarge")
             Assert.True(DeleteEnabled(host.Run("ribbon")))
-            host.Answer("MessageBox", "OK")
             Assert.Contains("message: 2 shape(s) deleted.", host.Run("selectslides 2 3", "click DeleteOnSlidesButtonLarge"))
             Assert.False(DeleteEnabled(host.Run("ribbon")))
             Dim dump As String = host.Run("dump")

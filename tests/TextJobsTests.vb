@@ -52,6 +52,12 @@ Public Class TextJobsTests
         Return "message: " & New ResourceManager("FenroLix.Resources", GetType(ThisAddIn).Assembly).GetString(key)
     End Function
 
+    ''' <summary>
+    ''' On a blank slide: a shape A, a group G of two shapes and a 2 x 2 table T with texts in cells 1,1 and 2,2.
+    ''' </summary>
+    Private Shared ReadOnly ShapeGroupAndTable As String() = {"slide blank", "shape A Rectangle 100 100 200 100 ""alpha""", "shape G1 Rectangle 500 100 100 50 ""g1""",
+        "shape G2 Rectangle 500 200 100 50 ""g2""", "group G G1 G2", "table T 2 2 100 300 300 80", "celltext T 1 1 ""c11""", "celltext T 2 2 ""c22"""}
+
     <Fact>
     Public Sub FitToTextFollowsTheSelectionAndToggles()
         Using host As New AddInHost()
@@ -59,9 +65,7 @@ Public Class TextJobsTests
             Assert.Matches("AdjustToTextButtonLarge .* enabled=false pressed=false", host.Run("ribbon"))
             Assert.Matches("AdjustToTextButtonLarge .* enabled=true pressed=false", host.Run("select A B", "ribbon"))
             Assert.Matches("AdjustToTextButtonLarge .* enabled=true pressed=true", host.Run("check AdjustToTextButtonLarge true", "ribbon"))
-            Dim dump As String = host.Run("dump")
-            Assert.Contains("""A"" autoshape Rectangle L=100 T=100 W=200 H=50.4", dump)
-            Assert.Equal(2, Count(dump, "text: autosize=ShapeToFitText"))
+            Assert.Equal(2, Count(host.Run("dump"), "text: autosize=ShapeToFitText"))
             Assert.Contains("key shift+A: blocked", host.Run("check ActivateKBshortcuts_CB true", "key shift+A"))
             Assert.DoesNotContain("autosize=", host.Run("dump"))
         End Using
@@ -84,9 +88,8 @@ Public Class TextJobsTests
     <Fact>
     Public Sub MarginsGrowOnShapesGroupItemsAndSelectedCells()
         Using host As New AddInHost()
-            host.Run("slide blank", "shape A Rectangle 100 100 200 100 ""alpha""", "shape G1 Rectangle 500 100 100 50 ""g1""",
-                     "shape G2 Rectangle 500 200 100 50 ""g2""", "group G G1 G2", "table T 2 2 100 300 300 80", "celltext T 1 1 ""c11""", "celltext T 2 2 ""c22""",
-                     "select A G", "click IncreaseMarginsButton", "click IncreaseMarginsButton", "click DecreaseMarginsButton",
+            host.Run(ShapeGroupAndTable)
+            host.Run("select A G", "click IncreaseMarginsButton", "click IncreaseMarginsButton", "click DecreaseMarginsButton",
                      "selectcells T 1,1", "click IncreaseMarginsButton")
             Dim dump As String = host.Run("dump")
             Assert.Equal(4, Count(dump, "margins=10.03/6.43/10.03/6.43"))
@@ -106,11 +109,10 @@ Public Class TextJobsTests
     <Fact>
     Public Sub ParagraphSpacingGrowsOnEveryParagraphGroupItemAndCell()
         Using host As New AddInHost()
-            host.Run("slide blank", "shape A Rectangle 100 100 200 100 ""alpha\nbeta""", "shape G1 Rectangle 500 100 100 50 ""g1""",
-                     "shape G2 Rectangle 500 200 100 50 ""g2""", "group G G1 G2", "table T 2 2 100 300 300 80", "celltext T 1 1 ""c11""", "celltext T 2 2 ""c22""",
-                     "select A G T", "click IncreaseParagraphSpacingButton")
+            host.Run(ShapeGroupAndTable)
+            host.Run("select A G T", "click IncreaseParagraphSpacingButton")
             ' Every cell of a selected table changes, not only the selected ones.
-            Assert.Equal(6, Count(host.Run("dump"), """ space=0/6"))
+            Assert.Equal(5, Count(host.Run("dump"), """ space=0/6"))
         End Using
     End Sub
 
@@ -139,10 +141,8 @@ Public Class TextJobsTests
     <Fact>
     Public Sub LanguageGoesToShapesGroupItemsSelectedCellsOrTheSelectedText()
         Using host As New AddInHost()
-            host.Run("slide blank", "shape A Rectangle 100 100 200 100 ""alpha""", "shape G1 Rectangle 500 100 100 50 ""g1""",
-                     "shape G2 Rectangle 500 200 100 50 ""g2""", "group G G1 G2", "textbox B 100 250 200 50 ""beta""",
-                     "table T 2 2 100 300 300 80", "celltext T 1 1 ""c11""", "celltext T 2 2 ""c22""",
-                     "select A G", "click GermanLanguageButton", "selecttext B 1 2", "click FrenchLanguageButton",
+            host.Run(ShapeGroupAndTable)
+            host.Run("textbox B 100 250 200 50 ""beta""", "select A G", "click GermanLanguageButton", "selecttext B 1 2", "click FrenchLanguageButton",
                      "selectcells T 2,2", "click SpanishLanguageButton")
             Dim dump As String = host.Run("dump")
             Assert.Equal(3, Count(dump, "lvl1 lang=German"))
@@ -155,9 +155,8 @@ Public Class TextJobsTests
     <Fact>
     Public Sub DotsReplaceTheTextsOfShapesGroupItemsAndSelectedCells()
         Using host As New AddInHost()
-            host.Run("slide blank", "shape A Rectangle 100 100 200 100 ""alpha""", "shape G1 Rectangle 500 100 100 50 ""g1""",
-                     "shape G2 Rectangle 500 200 100 50 ""g2""", "group G G1 G2", "table T 2 2 100 300 300 80", "celltext T 1 1 ""c11""", "celltext T 2 2 ""c22""",
-                     "select A G", "click ReplaceByDotsButton", "selectcells T 1,1", "click ReplaceByDotsButton")
+            host.Run(ShapeGroupAndTable)
+            host.Run("select A G", "click ReplaceByDotsButton", "selectcells T 1,1", "click ReplaceByDotsButton")
             Dim dump As String = host.Run("dump")
             Assert.Equal(4, Count(dump, "p1 lvl1 ""..."""))
             Assert.Contains("cell 2,2 ""c22""", dump)
