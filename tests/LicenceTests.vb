@@ -3,7 +3,7 @@ Imports FenroLix
 
 ''' <summary>
 ''' The licence grace rule every command rests on: the cached account data grants access while both
-''' of its last checks are at most 15 days old.
+''' of its last checks are at most 15 days old, and nothing is granted without the cache.
 ''' </summary>
 Public Class LicenceTests
     Implements IDisposable
@@ -21,15 +21,26 @@ Public Class LicenceTests
         Directory.Delete(mConfigFolder, True)
     End Sub
 
+    Private Shared Function AccessFromCache() As Boolean
+        Dim account As New UserAccount()
+        account.LoadFromDriveAsync().Wait()
+        Dim granted As Boolean = account.AccessGranted
+        account.Dispose()
+        Return granted
+    End Function
+
     <Theory>
     <InlineData(15, True)>
     <InlineData(16, False)>
     Public Sub CachedChecksGrantAccessForFifteenDays(daysSinceCheck As Integer, granted As Boolean)
         Assert.True(LicenceCache.Write(daysSinceCheck))
-        Using account As New UserAccount()
-            account.LoadFromDriveAsync().Wait()
-            Assert.Equal(granted, account.AccessGranted)
-        End Using
+        Assert.Equal(granted, AccessFromCache())
+    End Sub
+
+    <Fact>
+    Public Sub NoCacheNoAccess()
+        Assert.False(File.Exists(Utilities.GetUserDataFilePath()))
+        Assert.False(AccessFromCache())
     End Sub
 
 End Class
