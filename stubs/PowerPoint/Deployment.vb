@@ -57,23 +57,12 @@ Namespace System.Deployment.Application
     ''' </summary>
     Public NotInheritable Class UpdateCheckInfo
 
-        Private mUpdateAvailable As Boolean
-        Private mAvailableVersion As Global.System.Version
-
         Private Sub New()
         End Sub
 
         Public ReadOnly Property UpdateAvailable As Boolean
-            Get
-                Return mUpdateAvailable
-            End Get
-        End Property
 
         Public ReadOnly Property AvailableVersion As Global.System.Version
-            Get
-                Return mAvailableVersion
-            End Get
-        End Property
 
     End Class
 

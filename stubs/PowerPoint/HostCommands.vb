@@ -15,7 +15,7 @@ Public Module HostCommands
     ''' <summary>A new Application with one presentation of 960 x 540 pt (one slide with a title placeholder) in one active window.</summary>
     Public Function CreateApplication() As PowerPoint.Application
         Dim app As New PowerPoint.Application()
-        app.Presentations.AddNew(True)
+        app.Presentations.AddNew()
         Return app
     End Function
 
@@ -418,8 +418,7 @@ Public Module HostCommands
 
     ''' <summary>RRGGBB text to Office's RGB (red in the low byte).</summary>
     Private Function FromHex(text As String) As Integer
-        Dim hex As Integer = Convert.ToInt32(text.TrimStart("#"c), 16)
-        Return ((hex >> 16) And &HFF) Or (hex And &HFF00) Or ((hex And &HFF) << 16)
+        Return OfficeTheme.FromRrggbb(Convert.ToInt32(text.TrimStart("#"c), 16))
     End Function
 
     Private Function ToHex(rgb As Integer) As String

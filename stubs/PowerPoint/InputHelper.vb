@@ -20,7 +20,6 @@ Namespace InputHelper
         Alt = 1
         Control = 2
         Shift = 4
-        Windows = 8
     End Enum
 
 End Namespace

@@ -217,36 +217,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Select Case prst
                 Case "roundRect" : Return MsoAutoShapeType.msoShapeRoundedRectangle
                 Case "ellipse" : Return MsoAutoShapeType.msoShapeOval
-                Case "triangle" : Return MsoAutoShapeType.msoShapeIsoscelesTriangle
-                Case "rtTriangle" : Return MsoAutoShapeType.msoShapeRightTriangle
-                Case "diamond" : Return MsoAutoShapeType.msoShapeDiamond
                 Case "parallelogram" : Return MsoAutoShapeType.msoShapeParallelogram
-                Case "trapezoid" : Return MsoAutoShapeType.msoShapeTrapezoid
-                Case "pentagon" : Return MsoAutoShapeType.msoShapeRegularPentagon
-                Case "hexagon" : Return MsoAutoShapeType.msoShapeHexagon
-                Case "octagon" : Return MsoAutoShapeType.msoShapeOctagon
-                Case "homePlate" : Return MsoAutoShapeType.msoShapePentagon
-                Case "chevron" : Return MsoAutoShapeType.msoShapeChevron
                 Case "pie" : Return MsoAutoShapeType.msoShapePie
-                Case "arc" : Return MsoAutoShapeType.msoShapeArc
-                Case "blockArc" : Return MsoAutoShapeType.msoShapeBlockArc
-                Case "donut" : Return MsoAutoShapeType.msoShapeDonut
-                Case "moon" : Return MsoAutoShapeType.msoShapeMoon
-                Case "can" : Return MsoAutoShapeType.msoShapeCan
-                Case "cube" : Return MsoAutoShapeType.msoShapeCube
-                Case "plus" : Return MsoAutoShapeType.msoShapeCross
-                Case "heart" : Return MsoAutoShapeType.msoShapeHeart
-                Case "star5" : Return MsoAutoShapeType.msoShape5pointStar
-                Case "foldedCorner" : Return MsoAutoShapeType.msoShapeFoldedCorner
                 Case "rightArrow" : Return MsoAutoShapeType.msoShapeRightArrow
-                Case "leftArrow" : Return MsoAutoShapeType.msoShapeLeftArrow
                 Case "upArrow" : Return MsoAutoShapeType.msoShapeUpArrow
                 Case "downArrow" : Return MsoAutoShapeType.msoShapeDownArrow
-                Case "leftRightArrow" : Return MsoAutoShapeType.msoShapeLeftRightArrow
                 Case "mathPlus" : Return MsoAutoShapeType.msoShapeMathPlus
                 Case "mathMinus" : Return MsoAutoShapeType.msoShapeMathMinus
-                Case "mathMultiply" : Return MsoAutoShapeType.msoShapeMathMultiply
-                Case "mathDivide" : Return MsoAutoShapeType.msoShapeMathDivide
                 Case "mathEqual" : Return MsoAutoShapeType.msoShapeMathEqual
                 Case "mathNotEqual" : Return MsoAutoShapeType.msoShapeMathNotEqual
                 Case Else : Return MsoAutoShapeType.msoShapeRectangle
@@ -295,23 +272,19 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Private Sub ReadColor(color As ColorFormat, fill As XElement)
             Dim srgb As XElement = fill.Element(A + "srgbClr")
             If srgb IsNot Nothing Then
-                Dim hex As Integer = Convert.ToInt32(srgb.@val, 16)
-                color.RGB = ((hex >> 16) And &HFF) Or (hex And &HFF00) Or ((hex And &HFF) << 16)
+                color.RGB = OfficeTheme.FromRrggbb(Convert.ToInt32(srgb.@val, 16))
                 Return
             End If
             Dim scheme As XElement = fill.Element(A + "schemeClr")
             If scheme Is Nothing Then Return
             Select Case scheme.@val
-                Case "tx1", "dk1" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorText1
-                Case "bg1", "lt1" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorBackground1
-                Case "tx2", "dk2" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorText2
-                Case "bg2", "lt2" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorBackground2
+                Case "tx1" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorText1
+                Case "bg1" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorBackground1
+                Case "tx2" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorText2
                 Case "accent1" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent1
                 Case "accent2" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent2
                 Case "accent3" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent3
                 Case "accent4" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent4
-                Case "accent5" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent5
-                Case "accent6" : color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent6
             End Select
         End Sub
 

@@ -14,7 +14,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
     Friend Class CharFormat
         Friend Bold As MsoTriState = MsoTriState.msoFalse
         Friend Italic As MsoTriState = MsoTriState.msoFalse
-        Friend UnderlineStyle As MsoTextUnderlineType = CType(0, MsoTextUnderlineType)
+        Friend UnderlineStyle As MsoTextUnderlineType = MsoTextUnderlineType.msoNoUnderline
         Friend Name As String = "+mn-lt"
         Friend Size As Single = 18
         Friend Rgb As Integer = 0
@@ -39,13 +39,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Friend LineRuleBefore As MsoTriState = MsoTriState.msoFalse
         Friend LineRuleAfter As MsoTriState = MsoTriState.msoFalse
         Friend BulletVisible As MsoTriState = MsoTriState.msoFalse
-        ''' <summary>The bullet's kind while it is visible (1 = unnumbered).</summary>
-        Friend BulletType As MsoBulletType = CType(1, MsoBulletType)
         Friend BulletCharacter As Integer = 8226
         Friend BulletRelativeSize As Single = 1
         Friend BulletUseTextColor As MsoTriState = MsoTriState.msoTrue
         Friend BulletUseTextFont As MsoTriState = MsoTriState.msoTrue
-        Friend BulletStyle As MsoNumberedBulletStyle = CType(0, MsoNumberedBulletStyle)
+        Friend BulletStyle As MsoNumberedBulletStyle = MsoNumberedBulletStyle.msoBulletAlphaLCPeriod
 
         ''' <summary>A copy with the same values.</summary>
         Friend Function Clone() As ParaFormat
@@ -203,12 +201,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
             mLength = length
             mByCharacter = byCharacter
         End Sub
-
-        Friend ReadOnly Property Owner As Shape
-            Get
-                Return mOwner
-            End Get
-        End Property
 
         Friend ReadOnly Property Body As TextBody
             Get
@@ -408,7 +400,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         ''' <summary>All the text.</summary>
         Public ReadOnly Property TextRange As TextRange
             Get
-                Return New TextRange(mOwner, 1, -1)
+                Return New TextRange(New TextSpan(mOwner, 1, -1, False))
             End Get
         End Property
 
@@ -420,20 +412,22 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Property
     End Class
 
-    ''' <summary>A range of a shape's text (PowerPoint's own); enumerates its paragraphs or characters.</summary>
-    Public Class TextRange
+    ''' <summary>
+    ''' What PowerPoint's TextRange and Office's TextRange2 share: a live view over part of a shape's
+    ''' text (its span), its text, its paragraphs or characters as ranges of the same kind, and their
+    ''' language. For Each gives its paragraphs, or the characters of a Characters range.
+    ''' </summary>
+    Public MustInherit Class TextRangeBase(Of TRange)
         Implements IEnumerable
 
-        Private ReadOnly mSpan As TextSpan
-
-        ''' <summary>The range of length characters from start (1-based); length -1 = to the end.</summary>
-        Friend Sub New(owner As Shape, start As Integer, length As Integer)
-            mSpan = New TextSpan(owner, start, length, False)
-        End Sub
+        Friend ReadOnly mSpan As TextSpan
 
         Friend Sub New(span As TextSpan)
             mSpan = span
         End Sub
+
+        ''' <summary>A range of this kind over the span.</summary>
+        Friend MustOverride Function Over(span As TextSpan) As TRange
 
         ''' <summary>The range's text; setting it replaces the range.</summary>
         Public Property Text As String
@@ -446,13 +440,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Property
 
         ''' <summary>Whole paragraphs of the range: all, the Start-th, or Length of them from the Start-th.</summary>
-        Public Function Paragraphs(Optional Start As Integer = -1, Optional Length As Integer = -1) As TextRange
-            Return New TextRange(mSpan.Paragraphs(Start, Length))
+        Public Function Paragraphs(Optional Start As Integer = -1, Optional Length As Integer = -1) As TRange
+            Return Over(mSpan.Paragraphs(Start, Length))
         End Function
 
         ''' <summary>Characters of the range: all, the Start-th, or Length of them from the Start-th.</summary>
-        Public Function Characters(Optional Start As Integer = -1, Optional Length As Integer = -1) As TextRange
-            Return New TextRange(mSpan.Characters(Start, Length))
+        Public Function Characters(Optional Start As Integer = -1, Optional Length As Integer = -1) As TRange
+            Return Over(mSpan.Characters(Start, Length))
         End Function
 
         ''' <summary>Number of items: characters for a Characters range, paragraphs otherwise.</summary>
@@ -461,6 +455,33 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 Return mSpan.Count
             End Get
         End Property
+
+        ''' <summary>The proofing language of the characters; mixed (-2) when they differ.</summary>
+        Public Property LanguageID As MsoLanguageID
+            Get
+                Return mSpan.ReadFont(Function(c) c.LanguageID, MsoLanguageID.msoLanguageIDMixed)
+            End Get
+            Set(value As MsoLanguageID)
+                mSpan.WriteFont(Sub(c) c.LanguageID = value)
+            End Set
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return mSpan.Items().Select(Function(s) Over(s)).GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>A range of a shape's text (PowerPoint's own).</summary>
+    Public Class TextRange
+        Inherits TextRangeBase(Of TextRange)
+
+        Friend Sub New(span As TextSpan)
+            MyBase.New(span)
+        End Sub
+
+        Friend Overrides Function Over(span As TextSpan) As TextRange
+            Return New TextRange(span)
+        End Function
 
         ''' <summary>The indent level (1 to 5) of the range's first paragraph.</summary>
         Public ReadOnly Property IndentLevel As Integer
@@ -480,25 +501,14 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 Return New Font(mSpan)
             End Get
         End Property
-
-        ''' <summary>The proofing language of the characters; mixed (-2) when they differ.</summary>
-        Public Property LanguageID As MsoLanguageID
-            Get
-                Return mSpan.ReadFont(Function(c) c.LanguageID, CType(-2, MsoLanguageID))
-            End Get
-            Set(value As MsoLanguageID)
-                mSpan.WriteFont(Sub(c) c.LanguageID = value)
-            End Set
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mSpan.Items().Select(Function(s) New TextRange(s)).GetEnumerator()
-        End Function
     End Class
 
-    ''' <summary>Paragraph spacing of a PowerPoint text range.</summary>
-    Public Class ParagraphFormat
-        Private ReadOnly mSpan As TextSpan
+    ''' <summary>
+    ''' The paragraph spacing that PowerPoint's ParagraphFormat and Office's ParagraphFormat2 share:
+    ''' read from a range's first paragraph, written to all of them.
+    ''' </summary>
+    Public MustInherit Class ParagraphSpacing
+        Friend ReadOnly mSpan As TextSpan
 
         Friend Sub New(span As TextSpan)
             mSpan = span
@@ -539,6 +549,15 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 mSpan.WriteParagraph(Sub(p) p.LineRuleAfter = value)
             End Set
         End Property
+    End Class
+
+    ''' <summary>Paragraph spacing of a PowerPoint text range.</summary>
+    Public Class ParagraphFormat
+        Inherits ParagraphSpacing
+
+        Friend Sub New(span As TextSpan)
+            MyBase.New(span)
+        End Sub
     End Class
 
     ''' <summary>The font of a PowerPoint text range.</summary>
@@ -589,7 +608,7 @@ Namespace Microsoft.Office.Core
         ''' <summary>All the text.</summary>
         Public ReadOnly Property TextRange As TextRange2
             Get
-                Return New TextRange2(mOwner, 1, -1)
+                Return New TextRange2(New TextSpan(mOwner, 1, -1, False))
             End Get
         End Property
 
@@ -677,30 +696,17 @@ Namespace Microsoft.Office.Core
         End Property
     End Class
 
-    ''' <summary>A range of a shape's text (Office's); enumerates its paragraphs or characters.</summary>
+    ''' <summary>A range of a shape's text (Office's).</summary>
     Public Class TextRange2
-        Implements IEnumerable
-
-        Private ReadOnly mSpan As TextSpan
-
-        ''' <summary>The range of length characters from start (1-based); length -1 = to the end.</summary>
-        Friend Sub New(owner As Shape, start As Integer, length As Integer)
-            mSpan = New TextSpan(owner, start, length, False)
-        End Sub
+        Inherits TextRangeBase(Of TextRange2)
 
         Friend Sub New(span As TextSpan)
-            mSpan = span
+            MyBase.New(span)
         End Sub
 
-        ''' <summary>The range's text; setting it replaces the range.</summary>
-        Public Property Text As String
-            Get
-                Return mSpan.Text
-            End Get
-            Set(value As String)
-                mSpan.Text = value
-            End Set
-        End Property
+        Friend Overrides Function Over(span As TextSpan) As TextRange2
+            Return New TextRange2(span)
+        End Function
 
         ''' <summary>Number of characters.</summary>
         Public ReadOnly Property Length As Integer
@@ -714,23 +720,6 @@ Namespace Microsoft.Office.Core
             Return New TextRange2(mSpan.Item(Index))
         End Function
 
-        ''' <summary>Whole paragraphs of the range: all, the Start-th, or Length of them from the Start-th.</summary>
-        Public Function Paragraphs(Optional Start As Integer = -1, Optional Length As Integer = -1) As TextRange2
-            Return New TextRange2(mSpan.Paragraphs(Start, Length))
-        End Function
-
-        ''' <summary>Characters of the range: all, the Start-th, or Length of them from the Start-th.</summary>
-        Public Function Characters(Optional Start As Integer = -1, Optional Length As Integer = -1) As TextRange2
-            Return New TextRange2(mSpan.Characters(Start, Length))
-        End Function
-
-        ''' <summary>Number of items: characters for a Characters range, paragraphs otherwise.</summary>
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mSpan.Count
-            End Get
-        End Property
-
         Public ReadOnly Property ParagraphFormat As ParagraphFormat2
             Get
                 Return New ParagraphFormat2(mSpan)
@@ -741,16 +730,6 @@ Namespace Microsoft.Office.Core
             Get
                 Return New Font2(mSpan)
             End Get
-        End Property
-
-        ''' <summary>The proofing language of the characters; mixed (-2) when they differ.</summary>
-        Public Property LanguageID As MsoLanguageID
-            Get
-                Return mSpan.ReadFont(Function(c) c.LanguageID, CType(-2, MsoLanguageID))
-            End Get
-            Set(value As MsoLanguageID)
-                mSpan.WriteFont(Sub(c) c.LanguageID = value)
-            End Set
         End Property
 
         ''' <summary>Copies the range, with its formats, to the Application's clipboard.</summary>
@@ -767,18 +746,14 @@ Namespace Microsoft.Office.Core
         Public Function InsertAfter(NewText As String) As TextRange2
             Return New TextRange2(mSpan.InsertAfter(NewText))
         End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mSpan.Items().Select(Function(s) New TextRange2(s)).GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>The paragraph format of a range: read from its first paragraph, written to all of them.</summary>
     Public Class ParagraphFormat2
-        Private ReadOnly mSpan As TextSpan
+        Inherits ParagraphSpacing
 
         Friend Sub New(span As TextSpan)
-            mSpan = span
+            MyBase.New(span)
         End Sub
 
         ''' <summary>Alignment; mixed (-2) when the paragraphs differ.</summary>
@@ -823,42 +798,6 @@ Namespace Microsoft.Office.Core
                 mSpan.WriteParagraph(Sub(p) p.LeftIndent = value)
             End Set
         End Property
-
-        Public Property SpaceBefore As Single
-            Get
-                Return mSpan.ReadParagraph(Function(p) p.SpaceBefore)
-            End Get
-            Set(value As Single)
-                mSpan.WriteParagraph(Sub(p) p.SpaceBefore = value)
-            End Set
-        End Property
-
-        Public Property SpaceAfter As Single
-            Get
-                Return mSpan.ReadParagraph(Function(p) p.SpaceAfter)
-            End Get
-            Set(value As Single)
-                mSpan.WriteParagraph(Sub(p) p.SpaceAfter = value)
-            End Set
-        End Property
-
-        Public Property LineRuleBefore As MsoTriState
-            Get
-                Return mSpan.ReadParagraph(Function(p) p.LineRuleBefore, MsoTriState.msoTriStateMixed)
-            End Get
-            Set(value As MsoTriState)
-                mSpan.WriteParagraph(Sub(p) p.LineRuleBefore = value)
-            End Set
-        End Property
-
-        Public Property LineRuleAfter As MsoTriState
-            Get
-                Return mSpan.ReadParagraph(Function(p) p.LineRuleAfter, MsoTriState.msoTriStateMixed)
-            End Get
-            Set(value As MsoTriState)
-                mSpan.WriteParagraph(Sub(p) p.LineRuleAfter = value)
-            End Set
-        End Property
     End Class
 
     ''' <summary>The bullet of a range's paragraphs.</summary>
@@ -869,10 +808,10 @@ Namespace Microsoft.Office.Core
             mSpan = span
         End Sub
 
-        ''' <summary>msoBulletNone when the bullet is not visible, its kind otherwise.</summary>
+        ''' <summary>msoBulletNone when the bullet is not visible, an unnumbered bullet otherwise.</summary>
         Public ReadOnly Property Type As MsoBulletType
             Get
-                Return mSpan.ReadParagraph(Function(p) If(p.BulletVisible = MsoTriState.msoFalse, MsoBulletType.msoBulletNone, p.BulletType))
+                Return mSpan.ReadParagraph(Function(p) If(p.BulletVisible = MsoTriState.msoFalse, MsoBulletType.msoBulletNone, MsoBulletType.msoBulletUnnumbered))
             End Get
         End Property
 

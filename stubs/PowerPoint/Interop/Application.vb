@@ -21,6 +21,36 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Function
     End Module
 
+    ''' <summary>
+    ''' What the stand-in's collections share: their items in a list, PowerPoint's 1-based Item,
+    ''' Count, and For Each over a copy (so a loop may add or delete items).
+    ''' </summary>
+    Public MustInherit Class OfficeCollection(Of T)
+        Implements IEnumerable
+
+        Friend ReadOnly mItems As List(Of T)
+
+        Friend Sub New(items As List(Of T))
+            mItems = items
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return mItems.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(index As Object) As T
+            Get
+                Return ItemAt(mItems, index)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return mItems.ToList().GetEnumerator()
+        End Function
+    End Class
+
     ''' <summary>The application: presentations, windows, the clipboard and the events the add-in handles.</summary>
     Public Class Application
         Private ReadOnly mPresentations As Presentations
@@ -53,10 +83,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public ReadOnly Property ActiveWindow As DocumentWindow
             Get
-                For Each w As DocumentWindow In mWindows.mItems
-                    If w.Active = MsoTriState.msoTrue Then Return w
-                Next
-                Throw Fail("Application (unknown member) : Invalid request.  There is no active window.")
+                Return ActiveWindowFor("Application (unknown member)")
             End Get
         End Property
 
@@ -68,10 +95,14 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         ''' <summary>The active window, or Nothing when there is none.</summary>
         Friend Function FindActiveWindow() As DocumentWindow
-            For Each w As DocumentWindow In mWindows.mItems
-                If w.Active = MsoTriState.msoTrue Then Return w
-            Next
-            Return Nothing
+            Return mWindows.mItems.FirstOrDefault(Function(w) w.Active = MsoTriState.msoTrue)
+        End Function
+
+        ''' <summary>The active window; without one, fails as that member (such as "Slide.Select") does.</summary>
+        Friend Function ActiveWindowFor(member As String) As DocumentWindow
+            Dim w As DocumentWindow = FindActiveWindow()
+            If w Is Nothing Then Throw Fail(member & " : Invalid request.  There is no active window.")
+            Return w
         End Function
 
         ''' <summary>Opens a window on the presentation, shows its first slide and makes it the active one.</summary>
@@ -95,28 +126,24 @@ Namespace Microsoft.Office.Interop.PowerPoint
             w.Active = MsoTriState.msoFalse
         End Sub
 
-        ''' <summary>Raises WindowSelectionChange; as with COM events, a failing handler does not reach the caller.</summary>
         Friend Sub OnSelectionChange(sel As Selection)
-            Try
-                RaiseEvent WindowSelectionChange(sel)
-            Catch ex As Exception
-                Console.WriteLine("error: WindowSelectionChange handler: " & ex.Message)
-            End Try
+            Raise("WindowSelectionChange", Sub() RaiseEvent WindowSelectionChange(sel))
         End Sub
 
         Friend Sub OnPresentationClose(pres As Presentation)
-            Try
-                RaiseEvent PresentationClose(pres)
-            Catch ex As Exception
-                Console.WriteLine("error: PresentationClose handler: " & ex.Message)
-            End Try
+            Raise("PresentationClose", Sub() RaiseEvent PresentationClose(pres))
         End Sub
 
         Friend Sub OnAfterPresentationOpen(pres As Presentation)
+            Raise("AfterPresentationOpen", Sub() RaiseEvent AfterPresentationOpen(pres))
+        End Sub
+
+        ''' <summary>Raises the event; as with COM events, a failing handler does not reach the caller.</summary>
+        Private Sub Raise(name As String, handlers As Action)
             Try
-                RaiseEvent AfterPresentationOpen(pres)
+                handlers()
             Catch ex As Exception
-                Console.WriteLine("error: AfterPresentationOpen handler: " & ex.Message)
+                Console.WriteLine("error: " & name & " handler: " & ex.Message)
             End Try
         End Sub
 
@@ -145,29 +172,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ''' <summary>The open presentations.</summary>
     Public Class Presentations
-        Implements IEnumerable
+        Inherits OfficeCollection(Of Presentation)
         Private ReadOnly mApp As Application
-        Friend ReadOnly mItems As New List(Of Presentation)
 
         Friend Sub New(app As Application)
+            MyBase.New(New List(Of Presentation))
             mApp = app
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Object) As Presentation
-            Get
-                Return ItemAt(mItems, index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.ToList().GetEnumerator()
-        End Function
 
         ''' <summary>Reads a .pptx file: slides, shapes, groups, geometry, text and title placeholders.</summary>
         Public Function Open(FileName As String, Optional [ReadOnly] As MsoTriState = MsoTriState.msoFalse,
@@ -185,12 +196,12 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Return pres
         End Function
 
-        ''' <summary>A new presentation of 960 x 540 points with one title slide.</summary>
-        Friend Function AddNew(withWindow As Boolean) As Presentation
+        ''' <summary>A new presentation of 960 x 540 points with one title slide, in a new window.</summary>
+        Friend Function AddNew() As Presentation
             Dim pres As New Presentation(mApp, "Presentation" & (mItems.Count + 1))
             pres.Slides.AddSlide(1, pres.SlideMaster.CustomLayouts(1))
             mItems.Add(pres)
-            If withWindow Then mApp.NewWindow(pres)
+            mApp.NewWindow(pres)
             Return pres
         End Function
     End Class
@@ -279,33 +290,18 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ''' <summary>The layouts of a master.</summary>
     Public Class CustomLayouts
-        Implements IEnumerable
-        Friend ReadOnly mItems As New List(Of CustomLayout)
+        Inherits OfficeCollection(Of CustomLayout)
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Object) As CustomLayout
-            Get
-                Return ItemAt(mItems, index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
+        Friend Sub New()
+            MyBase.New(New List(Of CustomLayout))
+        End Sub
     End Class
 
     ''' <summary>A slide layout: its name and placeholders (a title placeholder or none).</summary>
     Public Class CustomLayout
-        Private ReadOnly mPres As Presentation
         Private ReadOnly mShapes As Shapes
 
         Friend Sub New(pres As Presentation, name As String, withTitle As Boolean)
-            mPres = pres
             Me.Name = name
             mShapes = New Shapes(pres.Application, Nothing)
             If withTitle Then mShapes.AddTitlePlaceholder(66, 28.75F, 828, 104.4F)
@@ -322,24 +318,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ''' <summary>The document windows.</summary>
     Public Class DocumentWindows
-        Implements IEnumerable
-        Friend ReadOnly mItems As New List(Of DocumentWindow)
+        Inherits OfficeCollection(Of DocumentWindow)
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Object) As DocumentWindow
-            Get
-                Return ItemAt(mItems, index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.ToList().GetEnumerator()
-        End Function
+        Friend Sub New()
+            MyBase.New(New List(Of DocumentWindow))
+        End Sub
     End Class
 
     ''' <summary>A window showing one slide of a presentation, with its selection.</summary>
@@ -463,36 +446,23 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public ReadOnly Property TextRange As TextRange
             Get
-                Select Case mType
-                    Case PpSelectionType.ppSelectionText
-                        Return New TextRange(mTextShape, mTextStart, mTextLength)
-                    Case PpSelectionType.ppSelectionShapes
-                        Return New TextRange(SingleTextShape(), 1, -1)
-                    Case Else
-                        Throw Fail("Selection (unknown member) : Invalid request.  Nothing appropriate is currently selected.")
-                End Select
+                Return New TextRange(SelectedText())
             End Get
         End Property
 
         Public ReadOnly Property TextRange2 As TextRange2
             Get
-                Select Case mType
-                    Case PpSelectionType.ppSelectionText
-                        Return New TextRange2(mTextShape, mTextStart, mTextLength)
-                    Case PpSelectionType.ppSelectionShapes
-                        Return New TextRange2(SingleTextShape(), 1, -1)
-                    Case Else
-                        Throw Fail("Selection (unknown member) : Invalid request.  Nothing appropriate is currently selected.")
-                End Select
+                Return New TextRange2(SelectedText())
             End Get
         End Property
 
-        ''' <summary>The one selected shape whose text a shapes selection stands for.</summary>
-        Private Function SingleTextShape() As Shape
-            If mShapes.Count <> 1 OrElse mShapes(0).Body Is Nothing Then
-                Throw Fail("Selection (unknown member) : Invalid request.  Nothing appropriate is currently selected.")
+        ''' <summary>The selected characters, or all the text of the one selected shape.</summary>
+        Private Function SelectedText() As TextSpan
+            If mType = PpSelectionType.ppSelectionText Then Return New TextSpan(mTextShape, mTextStart, mTextLength, False)
+            If mType = PpSelectionType.ppSelectionShapes AndAlso mShapes.Count = 1 AndAlso mShapes(0).Body IsNot Nothing Then
+                Return New TextSpan(mShapes(0), 1, -1, False)
             End If
-            Return mShapes(0)
+            Throw Fail("Selection (unknown member) : Invalid request.  Nothing appropriate is currently selected.")
         End Function
 
         Public Sub Unselect()
@@ -500,29 +470,14 @@ Namespace Microsoft.Office.Interop.PowerPoint
             mWindow.Application.OnSelectionChange(Me)
         End Sub
 
-        ''' <summary>Cuts the selected slides, shapes or text to the application's clipboard.</summary>
+        ''' <summary>Cuts the selected slides to the application's clipboard (the add-in cuts only a slides selection).</summary>
         Public Sub Cut()
-            Select Case mType
-                Case PpSelectionType.ppSelectionSlides
-                    Dim slides As List(Of Slide) = mSlides.ToList()
-                    Dim pres As Presentation = mWindow.Presentation
-                    For Each s As Slide In slides
-                        pres.Slides.RemoveSlide(s)
-                    Next
-                    mWindow.Application.Clipboard = slides
-                Case PpSelectionType.ppSelectionShapes
-                    Dim shapes As List(Of Shape) = mShapes.ToList()
-                    For Each s As Shape In shapes
-                        s.Detach()
-                    Next
-                    mWindow.Application.Clipboard = shapes
-                Case PpSelectionType.ppSelectionText
-                    Dim range As New TextRange2(mTextShape, mTextStart, mTextLength)
-                    range.Copy()
-                    range.Text = ""
-                Case Else
-                    Throw Fail("Selection.Cut : Invalid request.  Nothing appropriate is currently selected.")
-            End Select
+            If mType <> PpSelectionType.ppSelectionSlides Then Throw Fail("Selection.Cut : Invalid request.  No slides are selected.")
+            Dim slides As List(Of Slide) = mSlides.ToList()
+            For Each s As Slide In slides
+                mWindow.Presentation.Slides.RemoveSlide(s)
+            Next
+            mWindow.Application.Clipboard = slides
             Clear()
             mWindow.Application.OnSelectionChange(Me)
         End Sub

@@ -106,8 +106,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
         ''' <summary>The gradient style, or 0 for a solid fill.</summary>
         Friend Property GradientStyle As MsoGradientStyle
 
-        Friend Property GradientVariant As Integer
-
         Public Sub Solid()
             Visible = MsoTriState.msoTrue
             GradientStyle = 0
@@ -116,7 +114,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public Sub TwoColorGradient(Style As MsoGradientStyle, [Variant] As Integer)
             Visible = MsoTriState.msoTrue
             GradientStyle = Style
-            GradientVariant = [Variant]
         End Sub
 
         Friend Function Clone() As FillFormat
@@ -126,7 +123,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
             c.mBack.CopyFrom(mBack)
             c.Transparency = Transparency
             c.GradientStyle = GradientStyle
-            c.GradientVariant = GradientVariant
             Return c
         End Function
     End Class
@@ -172,25 +168,22 @@ Namespace Microsoft.Office.Core
 
     ''' <summary>The fixed Office-like theme the stand-ins use: RGB values (red in the low byte) of its colours.</summary>
     Friend Module OfficeTheme
-        Private Function Make(hex As Integer) As Integer
-            ' hex is written RRGGBB; Office keeps red in the low byte.
+        ''' <summary>Office's RGB value (red in the low byte) of a colour written RRGGBB.</summary>
+        Friend Function FromRrggbb(hex As Integer) As Integer
             Return ((hex >> 16) And &HFF) Or (hex And &HFF00) Or ((hex And &HFF) << 16)
         End Function
 
         Friend Function Rgb(index As MsoThemeColorIndex) As Integer
             Select Case index
-                Case MsoThemeColorIndex.msoThemeColorDark1, MsoThemeColorIndex.msoThemeColorText1 : Return Make(&H0)
-                Case MsoThemeColorIndex.msoThemeColorLight1, MsoThemeColorIndex.msoThemeColorBackground1 : Return Make(&HFFFFFF)
-                Case MsoThemeColorIndex.msoThemeColorDark2, MsoThemeColorIndex.msoThemeColorText2 : Return Make(&H44546A)
-                Case MsoThemeColorIndex.msoThemeColorLight2, MsoThemeColorIndex.msoThemeColorBackground2 : Return Make(&HE7E6E6)
-                Case MsoThemeColorIndex.msoThemeColorAccent1 : Return Make(&H4472C4)
-                Case MsoThemeColorIndex.msoThemeColorAccent2 : Return Make(&HED7D31)
-                Case MsoThemeColorIndex.msoThemeColorAccent3 : Return Make(&HA5A5A5)
-                Case MsoThemeColorIndex.msoThemeColorAccent4 : Return Make(&HFFC000)
-                Case MsoThemeColorIndex.msoThemeColorAccent5 : Return Make(&H5B9BD5)
-                Case MsoThemeColorIndex.msoThemeColorAccent6 : Return Make(&H70AD47)
-                Case MsoThemeColorIndex.msoThemeColorHyperlink : Return Make(&H563C1)
-                Case MsoThemeColorIndex.msoThemeColorFollowedHyperlink : Return Make(&H954F72)
+                Case MsoThemeColorIndex.msoThemeColorDark1, MsoThemeColorIndex.msoThemeColorText1 : Return FromRrggbb(&H0)
+                Case MsoThemeColorIndex.msoThemeColorBackground1 : Return FromRrggbb(&HFFFFFF)
+                Case MsoThemeColorIndex.msoThemeColorText2 : Return FromRrggbb(&H44546A)
+                Case MsoThemeColorIndex.msoThemeColorAccent1 : Return FromRrggbb(&H4472C4)
+                Case MsoThemeColorIndex.msoThemeColorAccent2 : Return FromRrggbb(&HED7D31)
+                Case MsoThemeColorIndex.msoThemeColorAccent3 : Return FromRrggbb(&HA5A5A5)
+                Case MsoThemeColorIndex.msoThemeColorAccent4 : Return FromRrggbb(&HFFC000)
+                Case MsoThemeColorIndex.msoThemeColorAccent5 : Return FromRrggbb(&H5B9BD5)
+                Case MsoThemeColorIndex.msoThemeColorAccent6 : Return FromRrggbb(&H70AD47)
                 Case Else : Return 0
             End Select
         End Function
@@ -198,10 +191,8 @@ Namespace Microsoft.Office.Core
 
     ''' <summary>A slide's theme colours.</summary>
     Public Class ThemeColorScheme
+        ''' <summary>The colour of a slot (the accent slots share their numbers with the theme colours').</summary>
         Public Function Colors(Index As MsoThemeColorSchemeIndex) As ThemeColor
-            If Index < MsoThemeColorSchemeIndex.msoThemeDark1 OrElse Index > MsoThemeColorSchemeIndex.msoThemeFollowedHyperlink Then
-                Throw New System.Runtime.InteropServices.COMException("ThemeColorScheme.Colors : The index into the specified collection is out of bounds.")
-            End If
             Return New ThemeColor(OfficeTheme.Rgb(CType(Index, MsoThemeColorIndex)))
         End Function
     End Class

@@ -244,49 +244,38 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
         End Property
 
-        ''' <summary>Flips the shape; a group's items are mirrored inside the group's box.</summary>
+        ''' <summary>Flips the shape upside down (the only flip the add-in makes); a group's items are mirrored inside the group's box.</summary>
         Public Sub Flip(FlipCmd As MsoFlipCmd)
             If Items IsNot Nothing Then
-                Dim l As Single = Left, t As Single = Top, w As Single = Width, h As Single = Height
+                Dim t As Single = Top, h As Single = Height
                 For Each s As Shape In Items
                     s.Flip(FlipCmd)
-                    If FlipCmd = MsoFlipCmd.msoFlipHorizontal Then
-                        s.Left = 2 * l + w - s.Left - s.Width
-                    Else
-                        s.Top = 2 * t + h - s.Top - s.Height
-                    End If
+                    s.Top = 2 * t + h - s.Top - s.Height
                 Next
             End If
-            If FlipCmd = MsoFlipCmd.msoFlipHorizontal Then
-                mHorizontalFlip = If(mHorizontalFlip = MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoTrue)
-            Else
-                mVerticalFlip = If(mVerticalFlip = MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoTrue)
-            End If
+            mVerticalFlip = If(mVerticalFlip = MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoTrue)
         End Sub
 
-        ''' <summary>Scales the height by Factor, of the current height or (pictures, RelativeToOriginalSize) of the picture's own.</summary>
-        Public Sub ScaleHeight(Factor As Single, RelativeToOriginalSize As MsoTriState, Optional fScale As MsoScaleFrom = MsoScaleFrom.msoScaleFromTopLeft)
-            Dim old As Single = Height
-            Dim base As Single = If(RelativeToOriginalSize <> MsoTriState.msoFalse AndAlso mType = MsoShapeType.msoPicture, mPictureHeight, old)
-            Dim target As Single = base * Factor
-            Dim oy As Single = Top + If(fScale = MsoScaleFrom.msoScaleFromMiddle, old / 2, If(fScale = MsoScaleFrom.msoScaleFromBottomRight, old, 0))
-            If old = 0 Then
-                If Items Is Nothing Then mHeight = target
-            Else
-                ScaleBox(1, target / old, Left, oy)
-            End If
+        ''' <summary>Scales the height by Factor about the top edge (the only fScale the add-in passes).</summary>
+        Public Sub ScaleHeight(Factor As Single, RelativeToOriginalSize As MsoTriState, fScale As MsoScaleFrom)
+            ScaleSide(True, Factor, RelativeToOriginalSize)
         End Sub
 
-        ''' <summary>Scales the width by Factor, of the current width or (pictures, RelativeToOriginalSize) of the picture's own.</summary>
-        Public Sub ScaleWidth(Factor As Single, RelativeToOriginalSize As MsoTriState, Optional fScale As MsoScaleFrom = MsoScaleFrom.msoScaleFromTopLeft)
-            Dim old As Single = Width
-            Dim base As Single = If(RelativeToOriginalSize <> MsoTriState.msoFalse AndAlso mType = MsoShapeType.msoPicture, mPictureWidth, old)
-            Dim target As Single = base * Factor
-            Dim ox As Single = Left + If(fScale = MsoScaleFrom.msoScaleFromMiddle, old / 2, If(fScale = MsoScaleFrom.msoScaleFromBottomRight, old, 0))
-            If old = 0 Then
-                If Items Is Nothing Then mWidth = target
-            Else
-                ScaleBox(target / old, 1, ox, Top)
+        ''' <summary>Scales the width by Factor about the left edge (the only fScale the add-in passes).</summary>
+        Public Sub ScaleWidth(Factor As Single, RelativeToOriginalSize As MsoTriState, fScale As MsoScaleFrom)
+            ScaleSide(False, Factor, RelativeToOriginalSize)
+        End Sub
+
+        ''' <summary>Scales the height (or width) to Factor times itself or (pictures, RelativeToOriginalSize) the picture's own.</summary>
+        Private Sub ScaleSide(vertical As Boolean, Factor As Single, RelativeToOriginalSize As MsoTriState)
+            Dim old As Single = If(vertical, Height, Width)
+            Dim own As Single = If(vertical, mPictureHeight, mPictureWidth)
+            Dim target As Single = If(RelativeToOriginalSize <> MsoTriState.msoFalse AndAlso mType = MsoShapeType.msoPicture, own, old) * Factor
+            If old <> 0 Then
+                Dim f As Single = target / old
+                ScaleBox(If(vertical, 1, f), If(vertical, f, 1), Left, Top)
+            ElseIf Items Is Nothing Then
+                If vertical Then mHeight = target Else mWidth = target
             End If
         End Sub
 
@@ -300,18 +289,8 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public Sub ZOrder(ZOrderCmd As MsoZOrderCmd)
             Dim list As List(Of Shape) = OwnerList()
             If list Is Nothing Then Return
-            Dim i As Integer = list.IndexOf(Me)
-            list.RemoveAt(i)
-            Select Case ZOrderCmd
-                Case MsoZOrderCmd.msoBringToFront, MsoZOrderCmd.msoBringInFrontOfText
-                    list.Add(Me)
-                Case MsoZOrderCmd.msoSendToBack, MsoZOrderCmd.msoSendBehindText
-                    list.Insert(0, Me)
-                Case MsoZOrderCmd.msoBringForward
-                    list.Insert(Math.Min(i + 1, list.Count), Me)
-                Case MsoZOrderCmd.msoSendBackward
-                    list.Insert(Math.Max(i - 1, 0), Me)
-            End Select
+            list.Remove(Me)
+            If ZOrderCmd = MsoZOrderCmd.msoSendToBack Then list.Insert(0, Me) Else list.Add(Me)
         End Sub
 
         ''' <summary>1-based position from the back.</summary>
@@ -428,23 +407,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public Sub Delete()
             Detach()
         End Sub
-
-        ''' <summary>Takes a group apart: its items go back on the slide at the group's place.</summary>
-        Public Function Ungroup() As ShapeRange
-            If Items Is Nothing Then Throw Fail("Shape.Ungroup : This member can only be accessed for a group.")
-            Dim list As List(Of Shape) = OwnerList()
-            Dim at As Integer = list.IndexOf(Me)
-            Dim children As List(Of Shape) = Items.ToList()
-            Detach()
-            For Each s As Shape In children
-                s.ParentGroupShape = ParentGroupShape
-                s.Container = Container
-                list.Insert(at, s)
-                at += 1
-            Next
-            Items.Clear()
-            Return New ShapeRange(mApp, children)
-        End Function
 #End Region
 
 #Region "Stand-in plumbing"
@@ -542,7 +504,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Friend Sub New(kind As MsoAutoShapeType)
             mValues = New List(Of Single)(DefaultsOf(kind))
-            If kind = MsoAutoShapeType.msoShapePie OrElse kind = MsoAutoShapeType.msoShapeArc OrElse kind = MsoAutoShapeType.msoShapeBlockArc Then mAngles = 2
+            If kind = MsoAutoShapeType.msoShapePie Then mAngles = 2
         End Sub
 
         Private Sub New(values As List(Of Single), angles As Integer)
@@ -552,33 +514,16 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Private Shared Function DefaultsOf(kind As MsoAutoShapeType) As Single()
             Select Case kind
-                Case MsoAutoShapeType.msoShapeRoundedRectangle, MsoAutoShapeType.msoShapeFoldedCorner,
-                     MsoAutoShapeType.msoShapePlaque, MsoAutoShapeType.msoShapeSnip1Rectangle, MsoAutoShapeType.msoShapeRound1Rectangle
+                Case MsoAutoShapeType.msoShapeRoundedRectangle, MsoAutoShapeType.msoShapeFoldedCorner
                     Return {0.16667F}
-                Case MsoAutoShapeType.msoShapeChevron, MsoAutoShapeType.msoShapePentagon, MsoAutoShapeType.msoShapeIsoscelesTriangle,
-                     MsoAutoShapeType.msoShapeMoon
+                Case MsoAutoShapeType.msoShapeChevron, MsoAutoShapeType.msoShapePentagon, MsoAutoShapeType.msoShapeIsoscelesTriangle
                     Return {0.5F}
-                Case MsoAutoShapeType.msoShapeTrapezoid, MsoAutoShapeType.msoShapeParallelogram, MsoAutoShapeType.msoShapeCan,
-                     MsoAutoShapeType.msoShapeCube, MsoAutoShapeType.msoShapeDonut, MsoAutoShapeType.msoShapeCross
+                Case MsoAutoShapeType.msoShapeParallelogram
                     Return {0.25F}
-                Case MsoAutoShapeType.msoShapeBevel, MsoAutoShapeType.msoShapeFrame
-                    Return {0.125F}
-                Case MsoAutoShapeType.msoShapeOctagon
-                    Return {0.29289F}
-                Case MsoAutoShapeType.msoShapeHexagon
-                    Return {0.25F, 1.1547F}
                 Case MsoAutoShapeType.msoShapePie
                     Return {0F, -90.0F}
-                Case MsoAutoShapeType.msoShapeArc
-                    Return {-90.0F, 0F}
-                Case MsoAutoShapeType.msoShapeBlockArc
-                    Return {180.0F, 0F, 0.25F}
-                Case MsoAutoShapeType.msoShapeRightArrow, MsoAutoShapeType.msoShapeLeftArrow, MsoAutoShapeType.msoShapeUpArrow,
-                     MsoAutoShapeType.msoShapeDownArrow, MsoAutoShapeType.msoShapeLeftRightArrow, MsoAutoShapeType.msoShapeUpDownArrow,
-                     MsoAutoShapeType.msoShapeCorner
+                Case MsoAutoShapeType.msoShapeRightArrow, MsoAutoShapeType.msoShapeUpArrow, MsoAutoShapeType.msoShapeDownArrow
                     Return {0.5F, 0.5F}
-                Case MsoAutoShapeType.msoShapeRound2SameRectangle
-                    Return {0.16667F, 0F}
                 Case MsoAutoShapeType.msoShapeMathPlus, MsoAutoShapeType.msoShapeMathMinus, MsoAutoShapeType.msoShapeMathMultiply
                     Return {0.2352F}
                 Case MsoAutoShapeType.msoShapeMathDivide

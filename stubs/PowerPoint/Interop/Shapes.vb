@@ -7,13 +7,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ''' <summary>The shapes of a slide (or the placeholders of a layout), back to front.</summary>
     Public Class Shapes
-        Implements IEnumerable
+        Inherits OfficeCollection(Of Shape)
         Private ReadOnly mApp As Application
         Private ReadOnly mSlide As Slide
         Private mNextLayoutId As Integer = 2
-        Friend ReadOnly mItems As New List(Of Shape)
 
         Friend Sub New(app As Application, sld As Slide)
+            MyBase.New(New List(Of Shape))
             mApp = app
             mSlide = sld
         End Sub
@@ -24,34 +24,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 Return mSlide
             End Get
         End Property
-
-        Friend ReadOnly Property Application As Application
-            Get
-                Return mApp
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        ''' <summary>A shape by 1-based position or by name.</summary>
-        Default Public ReadOnly Property Item(index As Object) As Shape
-            Get
-                If TypeOf index Is String Then
-                    Dim found As Shape = mItems.FirstOrDefault(Function(s) s.Name = CStr(index))
-                    If found Is Nothing Then Throw Fail("Item " & CStr(index) & " not found in the Shapes collection.")
-                    Return found
-                End If
-                Return ItemAt(mItems, index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.ToList().GetEnumerator()
-        End Function
 
         Public ReadOnly Property HasTitle As MsoTriState
             Get
@@ -209,31 +181,26 @@ Namespace Microsoft.Office.Interop.PowerPoint
             If w IsNot Nothing AndAlso mSlide IsNot Nothing AndAlso w.View.Slide Is mSlide Then w.Selection.SelectShapes(pasted, True)
         End Sub
 
-        ''' <summary>Some shapes by position or name (one, or an array of them); all of them without Index.</summary>
-        Public Function Range(Optional Index As Object = Nothing) As ShapeRange
+        ''' <summary>The shapes named in Index, an array of names.</summary>
+        Public Function Range(Index As Object) As ShapeRange
             Dim list As New List(Of Shape)
-            If Index Is Nothing Then
-                list.AddRange(mItems)
-            ElseIf TypeOf Index Is Array Then
-                For Each i As Object In CType(Index, Array)
-                    list.Add(Item(i))
-                Next
-            Else
-                list.Add(Item(Index))
-            End If
+            For Each name As Object In CType(Index, Array)
+                Dim found As Shape = mItems.FirstOrDefault(Function(s) s.Name = CStr(name))
+                If found Is Nothing Then Throw Fail("Item " & CStr(name) & " not found in the Shapes collection.")
+                list.Add(found)
+            Next
             Return New ShapeRange(mApp, list)
         End Function
     End Class
 
     ''' <summary>A set of shapes, as a selection, a Range or a Paste gives them.</summary>
     Public Class ShapeRange
-        Implements IEnumerable
+        Inherits OfficeCollection(Of Shape)
         Private ReadOnly mApp As Application
-        Private ReadOnly mItems As List(Of Shape)
 
         Friend Sub New(app As Application, items As List(Of Shape))
+            MyBase.New(items.ToList())
             mApp = app
-            mItems = items.ToList()
         End Sub
 
         Public ReadOnly Property Application As Application
@@ -241,27 +208,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 Return mApp
             End Get
         End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Object) As Shape
-            Get
-                If TypeOf index Is String Then
-                    Dim found As Shape = mItems.FirstOrDefault(Function(s) s.Name = CStr(index))
-                    If found Is Nothing Then Throw Fail("Item " & CStr(index) & " not found in the ShapeRange.")
-                    Return found
-                End If
-                Return ItemAt(mItems, index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.ToList().GetEnumerator()
-        End Function
 
         Public ReadOnly Property HasTextFrame As MsoTriState
             Get
@@ -339,7 +285,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public Sub ZOrder(ZOrderCmd As MsoZOrderCmd)
             Dim ordered As List(Of Shape) = mItems.OrderBy(Function(s) s.ZOrderPosition).ToList()
-            If ZOrderCmd = MsoZOrderCmd.msoSendToBack OrElse ZOrderCmd = MsoZOrderCmd.msoBringForward Then ordered.Reverse()
+            If ZOrderCmd = MsoZOrderCmd.msoSendToBack Then ordered.Reverse()
             For Each s As Shape In ordered
                 s.ZOrder(ZOrderCmd)
             Next
@@ -379,41 +325,17 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         ''' <summary>Selects these shapes in the active window.</summary>
         Public Sub [Select](Optional Replace As MsoTriState = MsoTriState.msoTrue)
-            Dim w As DocumentWindow = mApp.FindActiveWindow()
-            If w Is Nothing Then Throw Fail("ShapeRange.Select : Invalid request.  There is no active window.")
-            w.Selection.SelectShapes(mItems, Replace <> MsoTriState.msoFalse)
+            mApp.ActiveWindowFor("ShapeRange.Select").Selection.SelectShapes(mItems, Replace <> MsoTriState.msoFalse)
         End Sub
     End Class
 
     ''' <summary>The items of a group shape, back to front.</summary>
     Public Class GroupShapes
-        Implements IEnumerable
-        Private ReadOnly mItems As List(Of Shape)
+        Inherits OfficeCollection(Of Shape)
 
         Friend Sub New(items As List(Of Shape))
-            mItems = items
+            MyBase.New(items)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Object) As Shape
-            Get
-                If TypeOf Index Is String Then
-                    Dim found As Shape = mItems.FirstOrDefault(Function(s) s.Name = CStr(Index))
-                    If found Is Nothing Then Throw Fail("Item " & CStr(Index) & " not found in the group.")
-                    Return found
-                End If
-                Return ItemAt(mItems, Index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.ToList().GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>Collects the nodes of a freeform; ConvertToShape makes a shape of their bounding box.</summary>
@@ -428,15 +350,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
             mYs.Add(y)
         End Sub
 
-        ''' <summary>Adds a node: a line to (X1, Y1), or a curve through the control points to (X3, Y3).</summary>
+        ''' <summary>Adds a node: a line to (X1, Y1), the only segment the add-in draws.</summary>
         Public Sub AddNodes(SegmentType As MsoSegmentType, EditingType As MsoEditingType, X1 As Single, Y1 As Single,
                             Optional X2 As Single = 0, Optional Y2 As Single = 0, Optional X3 As Single = 0, Optional Y3 As Single = 0)
             mXs.Add(X1)
             mYs.Add(Y1)
-            If SegmentType = MsoSegmentType.msoSegmentCurve AndAlso EditingType = MsoEditingType.msoEditingCorner Then
-                mXs.Add(X2) : mYs.Add(Y2)
-                mXs.Add(X3) : mYs.Add(Y3)
-            End If
         End Sub
 
         Public Function ConvertToShape() As Shape

@@ -7,29 +7,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ''' <summary>The slides of a presentation, in order.</summary>
     Public Class Slides
-        Implements IEnumerable
+        Inherits OfficeCollection(Of Slide)
         Private ReadOnly mPres As Presentation
-        Friend ReadOnly mItems As New List(Of Slide)
 
         Friend Sub New(pres As Presentation)
+            MyBase.New(New List(Of Slide))
             mPres = pres
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Object) As Slide
-            Get
-                Return ItemAt(mItems, index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.ToList().GetEnumerator()
-        End Function
 
         ''' <summary>Adds a slide at Index (1-based) on the layout, with the layout's placeholders.</summary>
         Public Function AddSlide(Index As Integer, pCustomLayout As CustomLayout) As Slide
@@ -41,28 +25,18 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Return sld
         End Function
 
-        ''' <summary>All slides (no Index), one slide (an Integer) or several (an array of indexes).</summary>
+        ''' <summary>All slides (no Index), or the one at Index.</summary>
         Public Function Range(Optional Index As Object = Nothing) As SlideRange
-            Dim list As New List(Of Slide)
-            If Index Is Nothing Then
-                list.AddRange(mItems)
-            ElseIf TypeOf Index Is Array Then
-                For Each i As Object In CType(Index, Array)
-                    list.Add(ItemAt(mItems, i))
-                Next
-            Else
-                list.Add(ItemAt(mItems, Index))
-            End If
-            Return New SlideRange(list)
+            Return New SlideRange(If(Index Is Nothing, mItems.ToList(), New List(Of Slide) From {Item(Index)}))
         End Function
 
-        ''' <summary>Pastes the slides on the application's clipboard before Index, or at the end.</summary>
-        Public Function Paste(Optional Index As Integer = -1) As SlideRange
+        ''' <summary>Pastes the slides on the application's clipboard at the end.</summary>
+        Public Function Paste() As SlideRange
             Dim clip = TryCast(mPres.Application.Clipboard, List(Of Slide))
             If clip Is Nothing OrElse clip.Count = 0 Then
                 Throw Fail("Slides.Paste : Invalid request.  Clipboard is empty or contains data which may not be pasted here.")
             End If
-            Dim at As Integer = If(Index < 1, mItems.Count + 1, Index)
+            Dim at As Integer = mItems.Count + 1
             Dim pasted As New List(Of Slide)
             For Each s As Slide In clip
                 Dim copy As Slide = s.Clone(mPres)
@@ -91,35 +65,16 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ''' <summary>A set of slides, as a selection or a Range gives them.</summary>
     Public Class SlideRange
-        Implements IEnumerable
-        Private ReadOnly mItems As List(Of Slide)
+        Inherits OfficeCollection(Of Slide)
 
         Friend Sub New(items As List(Of Slide))
-            mItems = items
+            MyBase.New(items)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Object) As Slide
-            Get
-                Return ItemAt(mItems, index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.ToList().GetEnumerator()
-        End Function
 
         ''' <summary>Selects these slides in the active window.</summary>
         Public Sub [Select]()
             If mItems.Count = 0 Then Return
-            Dim w As DocumentWindow = mItems(0).Application.FindActiveWindow()
-            If w Is Nothing Then Throw Fail("SlideRange.Select : Invalid request.  There is no active window.")
-            w.Selection.SelectSlides(mItems)
+            mItems(0).Application.ActiveWindowFor("SlideRange.Select").Selection.SelectSlides(mItems)
         End Sub
     End Class
 
@@ -176,9 +131,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         ''' <summary>Selects this slide (a slides selection) in the active window.</summary>
         Public Sub [Select]()
-            Dim w As DocumentWindow = Application.FindActiveWindow()
-            If w Is Nothing Then Throw Fail("Slide.Select : Invalid request.  There is no active window.")
-            w.Selection.SelectSlides({Me})
+            Application.ActiveWindowFor("Slide.Select").Selection.SelectSlides({Me})
         End Sub
 
         ''' <summary>A copy of the slide with copies of its shapes, for a presentation.</summary>
