@@ -92,13 +92,10 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Set
         End Property
 
-        Public Property BackColor As ColorFormat
+        Public ReadOnly Property BackColor As ColorFormat
             Get
                 Return mBack
             End Get
-            Set(value As ColorFormat)
-                mBack.CopyFrom(value)
-            End Set
         End Property
 
         Public Property Transparency As Single
