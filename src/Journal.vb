@@ -80,17 +80,12 @@ Public Class Journal
     End Function
 
     ''' <summary>
-    ''' Discards the kept telemetry entries once they are uploaded; the file is deleted when
-    ''' eraseFile is True, else emptied.
+    ''' Discards the kept telemetry entries once they are uploaded: with eraseFile, their file is
+    ''' deleted.
     ''' </summary>
     Public Shared Sub VoidTelemetryData(eraseFile As Boolean)
         SyncLock mLock
-            If Not File.Exists(TelemetryFilePath) Then Return
-            If eraseFile Then
-                File.Delete(TelemetryFilePath)
-            Else
-                Utilities.EraseFileContent(TelemetryFilePath)
-            End If
+            If eraseFile AndAlso File.Exists(TelemetryFilePath) Then File.Delete(TelemetryFilePath)
         End SyncLock
     End Sub
 
