@@ -762,6 +762,7 @@ Public Class ShapeTable
         Dim currentLeft As Integer = 0
         Dim columnCount1 As Integer = 0
         i = 0
+        lastIsSep = False
         While i < mCells.Count
             mCells(i).extShapeGroup = mCells(i).extShapeGroup
             mCells(i).row = mCells(i).row

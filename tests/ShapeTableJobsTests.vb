@@ -222,6 +222,23 @@ Public Class ShapeTableJobsTests
     End Sub
 
     <Fact>
+    Public Sub ClearsTheEdgeSeparatorOfATableWithALineUnderIt()
+        Using host As New AddInHost()
+            host.Run("shape A1 Rectangle 100 100 80 40 a1", "shape A2 Rectangle 200 100 80 40 a2", "shape A3 Rectangle 300 100 80 40 a3",
+                     "line H1 100 155 380 155",
+                     "shape B1 Rectangle 100 165 80 40 b1", "shape B2 Rectangle 200 165 80 40 b2", "shape B3 Rectangle 300 165 80 40 b3",
+                     "shape C1 Rectangle 100 210 80 40 c1", "shape C2 Rectangle 200 210 80 40 c2", "shape C3 Rectangle 300 210 80 40 c3",
+                     "line V0 92 100 92 250", "line H9 100 260 380 260",
+                     "select A1 A2 A3 H1 B1 B2 B3 C1 C2 C3 V0 H9")
+            Dim dump As String = host.Run("click ClearUselessSeparatorsBtn", "dump")
+            ' The line under the table opens no column: the left-edge line is an edge separator too.
+            Assert.DoesNotContain("""H9""", dump)
+            Assert.DoesNotContain("""V0""", dump)
+            Assert.Contains("""H1""", dump)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FitsRowHeightsToTheirText()
         Using host As New AddInHost()
             host.Run("shape A1 Rectangle 100 100 80 60 a1", "shape A2 Rectangle 200 100 80 60 ""a2\nsecond\nthird""",
