@@ -13,6 +13,7 @@ Public Class AdjustBulletParamsForm
    Private Sub New(ByRef params As ParagraphStyleParameters)
       InitializeComponent()
       mStatus = FormStatus.Closed
+      mParams = params
 
       LoadParameters()
    End Sub
@@ -39,9 +40,9 @@ Public Class AdjustBulletParamsForm
    End Sub
 
    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-      Dim params As ParagraphStyleParameters = New ParagraphStyleParameters()
+      Dim params As ParagraphStyleParameters = mParams
 
-      ' Only a one-character entry is taken; empty or longer text keeps the new instance's value.
+      ' Only a one-character entry is taken; empty or longer text keeps the caller's value.
       ' GetChar counts from 1.
       If Len(Lev1BulletTextB.Text) = 1 Then
          params.BulletCharLevel1 = Convert.ToInt32(GetChar(Lev1BulletTextB.Text, 1))
@@ -64,6 +65,7 @@ Public Class AdjustBulletParamsForm
       End If
 
       params.AutoAdjustBulletParagraphSpace = AdjustBulletParagraphSpaceCB.Checked
+      mStatus = FormStatus.ClosedAndUpdateBullets
 
       ' Hiding keeps the form undisposed for the caller.
       Me.Hide()

@@ -38,6 +38,8 @@ Public Class ArrangeAsTableForm
         Else
             Dim nbrShapesRest As Integer = CInt(nbrShapes Mod ColNbrField.Value)
             Dim nbrRows As Integer = CInt((nbrShapes - nbrShapesRest) / ColNbrField.Value)
+            ' The remaining shapes start one more row.
+            If nbrShapesRest > 0 Then nbrRows += 1
             RowNbrField.Value = nbrRows
         End If
 

@@ -143,7 +143,7 @@ Public Class ExtendedShapeGroup
             Dim dif As Single = value - Me.Bottom
             For Each i In mListShapes
                 Dim sh As PowerPoint.Shape = i
-                sh.Left += dif
+                sh.Top += dif
             Next
         End Set
     End Property
@@ -435,10 +435,11 @@ Public Class ExtendedShapeGroup
             xzoom = newWidth / Me.Width
         End If
 
-        ' The group's corner is captured before the loop because moving the shapes changes Left
-        ' and Top as they are read.
+        ' The group's corner and surface are captured before the loop because moving and resizing
+        ' the shapes changes them as they are read.
         xpos = Me.Left
         ypos = Me.Top
+        Dim groupSurface As Single = Me.Surface
 
         ' Special Case, a single line can always be resized
         If mListShapes.Count = 1 AndAlso mListShapes.First.Type() = Office.MsoShapeType.msoLine Then
@@ -459,9 +460,9 @@ Public Class ExtendedShapeGroup
                     (((i.Type = Office.MsoShapeType.msoPicture) Or (i.Type = Office.MsoShapeType.msoWebVideo)) _
                         Or (Not i.HasTextFrame) _
                         Or ((CBool(i.HasTextFrame) AndAlso CBool(i.TextFrame2.HasText) _
-                                    AndAlso (i.TextFrame2.TextRange.Length < 3)) And (i.Width * i.Height < Me.Surface * 0.2)) _
+                                    AndAlso (i.TextFrame2.TextRange.Length < 3)) And (i.Width * i.Height < groupSurface * 0.2)) _
                         ) _
-            AndAlso Not (i.Width * i.Height >= Me.Surface * 0.75))
+            AndAlso Not (i.Width * i.Height >= groupSurface * 0.75))
 
             If Not cond Then
 

@@ -943,11 +943,11 @@ Public Class Ribbon1
     End Sub
 
     Public Sub InsertAboveTitleTrackerBtn_Click(ByVal control As IRibbonControl)
-        addin.InsertTitleTracker()
+        addin.InsertAboveTitleTracker()
     End Sub
 
     Public Sub InsertTitleTrackerBtn_Click(ByVal Control As IRibbonControl)
-        addin.InsertAboveTitleTracker()
+        addin.InsertTitleTracker()
     End Sub
 
     Public Sub InsertBreadcrumbBtn_Click(ByVal control As IRibbonControl)

@@ -108,6 +108,7 @@ Public Class ShapeStyleParameters
 
                 .ForeColor.ObjectThemeColor = Me.LineThemeColor
                 .DashStyle = Me.LineDashStyle
+                .Weight = Me.LineWeight
                 .Visible = Me.LineVisibilty
 
             End With

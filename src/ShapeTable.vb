@@ -282,6 +282,8 @@ Public Class ShapeTable
     Public ReadOnly Property AverageVerticalSpacing As Single
         Get
             If IsEmpty = True Then Return -1
+            ' A single row has no gap to measure.
+            If RowCount = 0 Then Return 0
             Dim i As Integer = 0
             Dim sum As Single = 0
             For i = 0 To RowCount
@@ -294,6 +296,8 @@ Public Class ShapeTable
     Public ReadOnly Property AverageHorizontalSpacing As Single
         Get
             If IsEmpty = True Then Return -1
+            ' A single column has no gap to measure.
+            If ColumnCount = 0 Then Return 0
             Dim i As Integer = 0
             Dim sum As Single = 0
             For i = 0 To ColumnCount
@@ -686,7 +690,7 @@ Public Class ShapeTable
 
         'set up row attributions
         Dim threshold As Single = mVerticalSpacing
-        Dim currentTop As Integer = 0
+        Dim currentTop As Single = 0
         Dim currentRow As Integer = 0
         Dim i As Integer = 0
         Dim lastIsSep As Boolean = False
@@ -759,7 +763,7 @@ Public Class ShapeTable
         'set up columnCount and column attribution
         mCells.Sort(Function(x, y) x.extShapeGroup.Left.CompareTo(y.extShapeGroup.Left))
         threshold = mHorizontalSpacing
-        Dim currentLeft As Integer = 0
+        Dim currentLeft As Single = 0
         Dim columnCount1 As Integer = 0
         i = 0
         lastIsSep = False
@@ -915,7 +919,7 @@ Public Class ShapeTable
             If isFound = True Then
                 currRow += 1
             Else 'need to shorten the row
-                For Each currCell In mCells
+                For Each currCell In mCells.ToList()
                     If currCell.row = currRow Then
                         mCells.Remove(currCell)
                     ElseIf currCell.row > currRow Then
@@ -937,7 +941,7 @@ Public Class ShapeTable
             If isFound = True Then
                 currCol += 1
             Else 'need to shorten the col
-                For Each currCell In mCells
+                For Each currCell In mCells.ToList()
                     If currCell.column = currCol Then
                         mCells.Remove(currCell)
                     ElseIf currCell.column > currCol Then
@@ -1201,6 +1205,12 @@ Public Class ShapeTable
         Dim charToday, charPrev As Char
         Dim c1 As Integer = 0
         Dim r1 As Integer = 0
+        While RowIsHorizontalSeparator(c1) = True
+            c1 += 1
+        End While
+        While ColumnIsVerticalSeparator(r1) = True
+            r1 += 1
+        End While
         Dim tableCellToday As TableCell = Cell(c1, r1)
         Dim isFirstChar As Boolean = True
         Dim lenCharTrack As Integer = 0
@@ -1237,6 +1247,9 @@ Public Class ShapeTable
                     End If
                 End If
                 r1 = 0
+                While ColumnIsVerticalSeparator(r1) = True
+                    r1 += 1
+                End While
                 c1 += 1
                 While RowIsHorizontalSeparator(c1) = True
                     c1 += 1

@@ -39,6 +39,7 @@ Public Class ShapeTableResizeForm
             End If
             'column horizontal spacing
             If mShapeTable.ColumnCount >= 1 Then
+                Me.ColumnSpacingUD.Enabled = True
                 Dim ch As Decimal = Convert.ToDecimal(Utilities.PointToCentimeters(mShapeTable.AverageHorizontalSpacing))
                 ' Spacing allows 0.10 to 3500, so a zero spacing is shown and later applied as
                 ' 0.10.
@@ -67,6 +68,7 @@ Public Class ShapeTableResizeForm
             End If
             'row vertical spacing
             If mShapeTable.RowCount >= 1 Then
+                Me.RowSpacingUD.Enabled = True
                 Dim rv As Decimal = Convert.ToDecimal(Utilities.PointToCentimeters(mShapeTable.AverageVerticalSpacing))
                 rv = Max(Me.RowSpacingUD.Minimum, rv)
                 rv = Min(Me.RowSpacingUD.Maximum, rv)

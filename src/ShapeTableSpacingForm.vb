@@ -9,13 +9,15 @@ Public Class ShapeTableSpacingForm
 
     Public Sub LoadValuesFromSettings()
 
+        ' The settings hold points and the controls centimetres, so each range is checked in
+        ' centimetres.
         Dim columnSpacing As Single = My.Settings.stColumnSpacing
 
-        If columnSpacing < CSng(ColumnSpacingUD.Minimum) Then
+        If Utilities.PointToCentimeters(columnSpacing) < CSng(ColumnSpacingUD.Minimum) Then
             columnSpacing = Globals.ThisAddIn.DefaultStColumnSpacing
         End If
 
-        If columnSpacing > CSng(ColumnSpacingUD.Maximum) Then
+        If Utilities.PointToCentimeters(columnSpacing) > CSng(ColumnSpacingUD.Maximum) Then
             columnSpacing = Globals.ThisAddIn.DefaultStColumnSpacing
         End If
 
@@ -25,11 +27,11 @@ Public Class ShapeTableSpacingForm
 
         columnSpacing = My.Settings.stRowSpacing
 
-        If columnSpacing < CSng(RowSpacingUD.Minimum) Then
+        If Utilities.PointToCentimeters(columnSpacing) < CSng(RowSpacingUD.Minimum) Then
             columnSpacing = Globals.ThisAddIn.DefaultStRowSpacing
         End If
 
-        If columnSpacing > CSng(RowSpacingUD.Maximum) Then
+        If Utilities.PointToCentimeters(columnSpacing) > CSng(RowSpacingUD.Maximum) Then
             columnSpacing = Globals.ThisAddIn.DefaultStRowSpacing
         End If
 

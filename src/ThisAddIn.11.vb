@@ -98,6 +98,8 @@ Partial Public NotInheritable Class ThisAddIn
 			ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 510.4578, 258.2037)
 			ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 510.4578, 249.02)
 			ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingAuto, 496.9431, 249.02)
+			' The last node repeats the start point, which closes the outline.
+			ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingAuto, width, height)
 			Dim s As Shape = ff.ConvertToShape()
 			CenterShapeOnSlide(s)
 

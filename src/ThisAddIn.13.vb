@@ -572,10 +572,10 @@ Partial Public NotInheritable Class ThisAddIn
                 ' garbage collection.
                 If System.Runtime.InteropServices.Marshal.IsComObject(pastedRange) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pastedRange)
             End If
-            legendForm.Close()
-            legendForm.Dispose()
-            legendForm = Nothing
         End If
+        legendForm.Close()
+        legendForm.Dispose()
+        legendForm = Nothing
     End Sub
 
     Public Sub InsertSlideSubtitle()

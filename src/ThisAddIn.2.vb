@@ -344,13 +344,13 @@ Partial Public NotInheritable Class ThisAddIn
                 ' rotation. Only their extreme value along one axis is used afterwards. With
                 ' rotation 0, they reduce to the plain box. Example: Top 100 and Height 50 give Y
                 ' values 100 and 150.
-                Dim corner1X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
+                Dim corner1X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
                 Dim corner1Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
                 Dim corner2X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
-                Dim corner2Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
+                Dim corner2Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
                 Dim corner3X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
-                Dim corner3Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
-                Dim corner4X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
+                Dim corner3Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
+                Dim corner4X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
                 Dim corner4Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
 
                 ' Only the computed coordinates are needed from here on, so the local reference to
@@ -410,13 +410,13 @@ Partial Public NotInheritable Class ThisAddIn
                 Dim referenceShapeCenterX As Integer = CInt(referenceShape.Left + referenceShape.Width / 2)
                 Dim referenceShapeCenterY As Integer = CInt(referenceShape.Top + referenceShape.Height / 2)
                 Dim rotationInRadians As Double = referenceShape.Rotation * Math.PI / 180
-                Dim corner1X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
+                Dim corner1X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
                 Dim corner1Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
                 Dim corner2X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
-                Dim corner2Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
+                Dim corner2Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
                 Dim corner3X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
-                Dim corner3Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
-                Dim corner4X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
+                Dim corner3Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
+                Dim corner4X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
                 Dim corner4Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
 
                 referenceShape = Nothing
@@ -472,13 +472,13 @@ Partial Public NotInheritable Class ThisAddIn
                 Dim referenceShapeCenterX As Integer = CInt(referenceShape.Left + referenceShape.Width / 2)
                 Dim referenceShapeCenterY As Integer = CInt(referenceShape.Top + referenceShape.Height / 2)
                 Dim rotationInRadians As Double = referenceShape.Rotation * Math.PI / 180
-                Dim corner1X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
+                Dim corner1X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
                 Dim corner1Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
                 Dim corner2X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
-                Dim corner2Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
+                Dim corner2Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
                 Dim corner3X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
-                Dim corner3Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
-                Dim corner4X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
+                Dim corner3Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
+                Dim corner4X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
                 Dim corner4Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
 
                 referenceShape = Nothing
@@ -531,13 +531,13 @@ Partial Public NotInheritable Class ThisAddIn
                 Dim referenceShapeCenterX As Integer = CInt(referenceShape.Left + referenceShape.Width / 2)
                 Dim referenceShapeCenterY As Integer = CInt(referenceShape.Top + referenceShape.Height / 2)
                 Dim rotationInRadians As Double = referenceShape.Rotation * Math.PI / 180
-                Dim corner1X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
+                Dim corner1X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
                 Dim corner1Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
                 Dim corner2X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
-                Dim corner2Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
+                Dim corner2Y = CInt(referenceShapeCenterY - referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
                 Dim corner3X = CInt(referenceShapeCenterX - referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
-                Dim corner3Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
-                Dim corner4X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) + referenceShape.Height / 2 * Math.Sin(rotationInRadians))
+                Dim corner3Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) - referenceShape.Width / 2 * Math.Sin(rotationInRadians))
+                Dim corner4X = CInt(referenceShapeCenterX + referenceShape.Width / 2 * Math.Cos(rotationInRadians) - referenceShape.Height / 2 * Math.Sin(rotationInRadians))
                 Dim corner4Y = CInt(referenceShapeCenterY + referenceShape.Height / 2 * Math.Cos(rotationInRadians) + referenceShape.Width / 2 * Math.Sin(rotationInRadians))
 
                 referenceShape = Nothing

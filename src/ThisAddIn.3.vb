@@ -53,11 +53,15 @@ Partial Public NotInheritable Class ThisAddIn
 
                     ' Top and Left are read before resizing and written back afterwards, so each
                     ' shape keeps its top-left corner, rounded to whole points, whatever the
-                    ' resize does to it.
+                    ' resize does to it. A locked aspect ratio is released for the resize and
+                    ' restored, so that setting the height does not change the width again.
                     Dim t As Integer = CInt(wdw.Selection.ShapeRange.Item(i).Top)
                     Dim l As Integer = CInt(wdw.Selection.ShapeRange.Item(i).Left)
+                    Dim lockStatus As Office.MsoTriState = wdw.Selection.ShapeRange.Item(i).LockAspectRatio
+                    wdw.Selection.ShapeRange.Item(i).LockAspectRatio = Office.MsoTriState.msoFalse
                     wdw.Selection.ShapeRange.Item(i).Width = w
                     wdw.Selection.ShapeRange.Item(i).Height = h
+                    wdw.Selection.ShapeRange.Item(i).LockAspectRatio = lockStatus
                     wdw.Selection.ShapeRange.Item(i).Top = t
                     wdw.Selection.ShapeRange.Item(i).Left = l
                     i += 1
@@ -389,6 +393,7 @@ Partial Public NotInheritable Class ThisAddIn
         boldColorForText = frm.GetOptionSelected()
         If frm.status = ColorBoldedTextForm.FormResults.closedProceed Then ColorBoldText()
         frm.Close()
+        frm.Dispose()
         frm = Nothing
     End Sub
     ''' <summary>

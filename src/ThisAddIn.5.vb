@@ -768,6 +768,7 @@ Partial Public NotInheritable Class ThisAddIn
                                 If addVertSeparator Then
                                     theRect = theSlide.Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, cl_left, colHeaderTopMargin, cl_left, topOffset + slideHeight)
                                     theRect.Select(MsoTriState.msoFalse)
+                                    mVisualStyle.ShapeTableStyle.StyleSeparator(theRect)
                                     rowCount = rowCount + 1
                                 Else
                                     rowCount = rowCount + 1
@@ -822,10 +823,9 @@ Partial Public NotInheritable Class ThisAddIn
                 theGroup = theDoc.Selection.ShapeRange.Group()
             End If
 
-            ShapesTableForm.Dispose()
-            ShapesTableForm = Nothing
-
         End If
+        ShapesTableForm.Dispose()
+        ShapesTableForm = Nothing
 
     End Sub
 

@@ -78,10 +78,12 @@ Partial Public NotInheritable Class ThisAddIn
         If tDocWnd.Selection.Type = PowerPoint.PpSelectionType.ppSelectionShapes Then
             If tDocWnd.Selection.ShapeRange.Count > 0 Then
                 Dim tOk As Boolean = True
-                ' These stored defaults are used unless the spacing dialog is shown and confirmed.
+                ' These stored defaults are used unless the spacing dialog is shown; once shown,
+                ' nothing moves unless it is confirmed.
                 Dim tColSp As Single = mDefaultStColumnSpacing
                 Dim tRowSp As Single = mDefaultStRowSpacing
                 If AskForShapeTableSpacing Then
+                    tOk = False
                     Dim tShapeTableSpacingForm As New ShapeTableSpacingForm()
                     tShapeTableSpacingForm.LoadValuesFromSettings()
                     tShapeTableSpacingForm.ShowDialog()
@@ -232,7 +234,7 @@ Partial Public NotInheritable Class ThisAddIn
                 topShapeForDeletion = tDocWnd.Selection.ShapeRange.Item(1).Top
                 ' Only a single selected shape can be earmarked, because its position and types
                 ' become the pattern for DeleteOnSlides.
-                shapeTypeForDeletion = CType(tDocWnd.Selection.ShapeRange.Item(1).Type, Microsoft.Office.Core.MsoShadowType)
+                shapeTypeForDeletion = CType(tDocWnd.Selection.ShapeRange.Item(1).Type, Microsoft.Office.Core.MsoShapeType)
                 autoshapeTypeForDeletion = tDocWnd.Selection.ShapeRange.Item(1).AutoShapeType
                 backgroundFillShapeForDeletion = tDocWnd.Selection.ShapeRange.Item(1).Fill.BackColor
                 mRibbon.Invalidate("DeleteOnSlidesButtonLarge")

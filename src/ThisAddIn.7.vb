@@ -182,16 +182,17 @@ Partial Public NotInheritable Class ThisAddIn
             ' last.
             Dim shapeTitle As PowerPoint.Shape = CType(mDocWindow.View.Slide, PowerPoint.Slide).Shapes.AddShape(Microsoft.Office.Core.MsoAutoShapeType.msoShapeRectangle, 0, 0, 800, 300)
             Dim index As Integer = 1
-            If mTitles.Count = 0 Then
+            ' Only the two empty starting slots: no slide has a title.
+            If mTitles.Count = 2 Then
                 shapeTitle.TextFrame2.TextRange.Text = My.Resources.Resources.ResourceManager.GetString("NoTitlesInTheDocument")
             Else
                 For Each mTitle In mTitles
                     ' mTitles starts with two empty slots (index 0 and 1) from its declaration,
                     ' and whitespace-only titles pass the check above, so this skips both; index
-                    ' counts only the titles actually written.
+                    ' counts only the titles actually written, and no line break follows the last.
                     If Not IsNothing(mTitle) AndAlso mTitle.Trim() <> String.Empty Then
                         shapeTitle.TextFrame2.TextRange.Text += mTitle
-                        If index <> mTitles.Count Then
+                        If index <> mTitles.Count(Function(t) Not IsNothing(t) AndAlso t.Trim() <> String.Empty) Then
                             shapeTitle.TextFrame2.TextRange.Text += vbCrLf
                         End If
                         index += 1

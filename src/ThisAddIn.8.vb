@@ -288,7 +288,7 @@ Partial Public NotInheritable Class ThisAddIn
                 ' A divider is recognised either by a name containing "Backup_divider" or by a
                 ' title reading "backup" in any letter case.
                 For Each MarkBackUpSlide In Globals.ThisAddIn.Application.ActivePresentation.Slides
-                    If MarkBackUpSlide.Shapes.HasTitle Then
+                    If MarkBackUpSlide.Shapes.HasTitle OrElse InStr(MarkBackUpSlide.Name, "Backup_divider") > 0 Then
                         If InStr(MarkBackUpSlide.Name, "Backup_divider") > 0 Then
                             FoundAlready = True
                             Exit For
@@ -401,8 +401,9 @@ Partial Public NotInheritable Class ThisAddIn
                     .Fill.Transparency = 0
                     .Fill.Solid()
                     .Line.Visible = MsoTriState.msoFalse
-                    ' These pie angles span from -90 to 0 degrees, one quarter of the circle.
-                    .Adjustments.Item(2) = 0
+                    ' The pie spans currentQuarter quarters from -90 degrees: one of 4 spans -90 to
+                    ' 0 degrees.
+                    .Adjustments.Item(2) = startingAngleTotal + rotationQuarter * currentQuarter
                     .Adjustments.Item(1) = -90
 
                     .Tags.Add("SPECIAL_SHAPE_TYPE", "ST_MOON_FOREGROUND")

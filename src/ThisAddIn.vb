@@ -29,7 +29,7 @@ Partial Public NotInheritable Class ThisAddIn
     Private verticalSpaceCopied As Integer
     Private topPositionCopied As Integer
     Private leftPositionCopied As Integer
-    Private shapeTypeForDeletion As MsoShadowType
+    Private shapeTypeForDeletion As MsoShapeType
     Private autoshapeTypeForDeletion As MsoAutoShapeType
     Private topShapeForDeletion As Single
     Private leftShapeForDeletion As Single
@@ -302,11 +302,13 @@ Partial Public NotInheritable Class ThisAddIn
                     End If
                 End If
             Next
-            ' If no shape has a text frame, the enabled and checked flags keep their previous
-            ' values.
+            ' If no shape has a text frame, the button is disabled and unchecked.
             If hasTextFrame Then
                 mAdjustToTextEnabled = True
                 mAdjustToTextChecked = allAdjustToText
+            Else
+                mAdjustToTextEnabled = False
+                mAdjustToTextChecked = False
             End If
         End If
         mRibbon.Invalidate("AdjustToTextButtonLarge")

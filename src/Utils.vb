@@ -1,6 +1,6 @@
 Module Utils
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
     Public Function FileExists(path As String) As Boolean
         ' Dir keeps shared search state, so calling it here resets any Dir enumeration in
         ' progress.

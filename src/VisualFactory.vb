@@ -92,6 +92,7 @@ Public Class VisualFactory
                     mStyleFile = Nothing
                 End If
                 mStyleFile = New StyleFile(value)
+                mTimer.Start()
                 mStyleFilePath = value
                 My.Settings.styleFilePath = value
                 My.Settings.Save()

@@ -90,6 +90,10 @@ Public Class PositionJobsTests
             Assert.Equal("L=10 T=10 W=40.4 H=29.6", Box(dump, "S0"))
             Assert.Equal("L=20 T=101 W=40 H=30", Box(dump, "S1"))
             Assert.Equal("L=720 T=381 W=40 H=30", Box(dump, "S29"))
+            ' A picture's locked aspect ratio does not keep it from taking both sizes.
+            Dim flag As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", "Visuals", "square-flags", "croatia.png")
+            dump = host.Run("picture P " & flag & " 300 450 40 40", "select S0 P", "click MakeSameSizeButtonLarge", "dump")
+            Assert.Equal("L=300 T=450 W=40 H=30", Box(dump, "P"))
         End Using
     End Sub
 
@@ -102,6 +106,12 @@ Public Class PositionJobsTests
             Assert.Equal("L=600 T=350 W=60 H=30", Box(dump, "T"))
             dump = host.Run("click ExtendToTopButton", "click ExtendToStartLeftButton", "dump")
             Assert.Equal("L=300 T=200 W=360 H=180", Box(dump, "T"))
+            ' A reference turned by 135 degrees reaches from 97 to 203 across and from 72 to 178 down.
+            host.Run("shape Q Rectangle 100 100 100 50", "set Q rotation 135", "shape V Rectangle 300 100 40 40", "shape W Rectangle 20 300 40 40")
+            dump = host.Run("select Q V", "click ExtendToBottomEndButton", "click ExtendToTopButton",
+                            "select Q W", "click ExtendToRightEndButton", "click ExtendToStartLeftButton", "dump")
+            Assert.Equal("L=300 T=72 W=40 H=106", Box(dump, "V"))
+            Assert.Equal("L=97 T=300 W=106 H=40", Box(dump, "W"))
         End Using
     End Sub
 
@@ -121,6 +131,9 @@ Public Class PositionJobsTests
         Using host As New AddInHost()
             host.Run("shape A Rectangle 100 100 50 30", "shape B Rectangle 300 300 60 50", "shape C Oval 500 200 40 40",
                      "shape D Rectangle 700 400 30 20", "shape E Rectangle 20 450 50 50", "select A B C D E")
+            ' Five shapes in two columns take three rows.
+            host.Answer("ArrangeAsTableForm", "ColNbrField=2", "close")
+            Assert.Contains("RowNbrField: 3", host.Run("click StackShapesButton"))
             host.Answer("ArrangeAsTableForm", "ColNbrField=2", "RowSpacingField=10", "ColSpacingField=5", "OkBtn")
             Dim output As String = host.Run("click StackShapesButton", "dump")
             Assert.Equal("L=155 T=100 W=60 H=50", Box(output, "B"))

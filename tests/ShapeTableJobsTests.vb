@@ -100,7 +100,7 @@ Public Class ShapeTableJobsTests
     End Sub
 
     <Fact>
-    Public Sub SpacingDialogGivesTheSpacingsSavesThemAndCancelKeepsFivePoints()
+    Public Sub SpacingDialogGivesTheSpacingsSavesThemAndCancelMovesNothing()
         Using host As New AddInHost()
             host.Run(Grid)
             host.Run("check AskForSpacingArrangeAsStCB true")
@@ -115,9 +115,13 @@ Public Class ShapeTableJobsTests
             host.Run("click AlignShapesAsTable")
             Assert.Equal(dump, host.Run("dump"))
             host.Answer("ShapeTableSpacingForm", "ColumnSpacingUD=2", "RowSpacingUD=2", "ButtonCancel")
-            dump = host.Run("click AlignShapesAsTable", "dump")
-            AssertBox(dump, "A2", "L=190 T=100")
-            AssertBox(dump, "B1", "L=100 T=150")
+            host.Run("click AlignShapesAsTable")
+            Assert.Equal(dump, host.Run("dump"))
+            ' A saved spacing over 3500 pt (130 cm) is within the dialog's centimetre range.
+            host.Answer("ShapeTableSpacingForm", "ColumnSpacingUD=130", "ButtonOk")
+            host.Run("click AlignShapesAsTable")
+            host.Answer("ShapeTableSpacingForm", "close")
+            Assert.Contains("ColumnSpacingUD: 130.00", host.Run("click AlignShapesAsTable"))
         End Using
     End Sub
 
@@ -198,6 +202,11 @@ Public Class ShapeTableJobsTests
             Assert.Equal({"x1", "y1", "z1", "x2", "", "z2"}, {"A1", "A2", "A3", "B1", "B2", "B3"}.Select(Function(n) Text(dump, n)))
             Assert.DoesNotContain("over", dump)
             Assert.DoesNotContain("x3", dump)
+            ' Separators on the table's top and left edges take no field either.
+            host.Run("shape C1 Rectangle 100 300 80 40 c1", "shape C2 Rectangle 200 300 80 40 c2", "line T0 100 290 280 290", "line L0 90 300 90 340",
+                     "select C1 C2 T0 L0", "setclipboard ""p\tq""")
+            dump = host.Run("click PasteDataFromTable", "dump")
+            Assert.Equal({"p", "q"}, {"C1", "C2"}.Select(Function(n) Text(dump, n)))
         End Using
     End Sub
 
@@ -264,6 +273,13 @@ Public Class ShapeTableJobsTests
             AssertBox(dump, "H1", "L=100 T=171.17 W=280.51 H=0")
             AssertBox(dump, "B2", "L=202.01 T=185.35 W=85 H=57")
             AssertBox(dump, "V1", "L=193.5 T=100 W=0 H=142.35")
+            ' A label a quarter of its cell's size stretches with the cell's background, which is
+            ' resized before it.
+            host.Run("shape BG Rectangle 100 300 100 100 bg", "shape L Rectangle 110 310 50 50 A", "shape C2 Rectangle 250 300 100 100 c2", "select BG L C2")
+            host.Answer("ShapeTableResizeForm", "ResizeRowsCB=false", "ResizeColumnsCB=true", "ColumnWidthUD=7.06", "CloseAndApplyBtn")
+            dump = host.Run("click STsizingDialogBtn", "dump")
+            AssertBox(dump, "BG", "L=100 T=300 W=200 H=100")
+            AssertBox(dump, "L", "L=120 T=310 W=100 H=50")
         End Using
     End Sub
 

@@ -33,8 +33,9 @@ Public Class SlideJobsTests
             host.Run("title ""First topic""", "slide blank", "slide title", "title ""Second topic""", "slide blank", "click TitlesToBulletsButtonLarge")
             Dim box As String = SlideDump(host.Run("dump"), 4)
             Assert.Matches("autoshape Rectangle L=80 T=[\d.]+ W=800 ", box)
-            ' every title is followed by a line break, so the last paragraph is empty
-            Assert.Matches("p1 lvl1 bullet ""First topic""[^\n]*\n\s+p2 lvl1 bullet ""Second topic""[^\n]*\n\s+p3 lvl1 bullet """"", box)
+            ' no line break follows the last title, so no empty paragraph ends the box
+            Assert.Matches("p1 lvl1 bullet ""First topic""[^\n]*\n\s+p2 lvl1 bullet ""Second topic""", box)
+            Assert.DoesNotContain("p3 ", box)
         End Using
     End Sub
 

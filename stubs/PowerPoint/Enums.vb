@@ -138,11 +138,6 @@ Namespace Microsoft.Office.Core
         msoNoUnderline = 0
     End Enum
 
-    ''' <summary>Shadow kinds (the add-in keeps a shape type in a field of this type).</summary>
-    Public Enum MsoShadowType
-        msoShadowMixed = -2
-    End Enum
-
     ''' <summary>Theme colour slots.</summary>
     Public Enum MsoThemeColorIndex
         msoNotThemeColor = 0

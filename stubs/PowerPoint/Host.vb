@@ -489,13 +489,13 @@ Public Module Host
     End Sub
 
     ''' <summary>
-    ''' Prints the text of each label and text box of the dialog, on any of its tabs.
+    ''' Prints the text of each label, text box and spin box of the dialog, on any of its tabs.
     ''' </summary>
     Private Sub PrintDialog(parent As Control)
         If TypeOf parent Is Form Then Console.WriteLine("dialog: " & FormName(DirectCast(parent, Form)) & " shows")
         For Each c As Control In parent.Controls
-            If TypeOf c Is Label OrElse TypeOf c Is TextBoxBase Then Console.WriteLine("  " & c.Name & ": " & Escape(c.Text))
-            PrintDialog(c)
+            If TypeOf c Is Label OrElse TypeOf c Is TextBoxBase OrElse TypeOf c Is UpDownBase Then Console.WriteLine("  " & c.Name & ": " & Escape(c.Text))
+            If Not TypeOf c Is UpDownBase Then PrintDialog(c)
         Next
     End Sub
 
