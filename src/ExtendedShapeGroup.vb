@@ -107,8 +107,7 @@ Public Class ExtendedShapeGroup
             ' Every shape moves by the same offset, so the layout inside the group is kept.
             ' Example: a Top of 50 set to 80 moves each shape down by 30.
             Dim dif As Single = value - Me.Top
-            For Each i In mListShapes
-                Dim sh As PowerPoint.Shape = i
+            For Each sh In mListShapes
                 sh.Top += dif
             Next
         End Set
@@ -125,8 +124,7 @@ Public Class ExtendedShapeGroup
                 Exit Property
             End If
             Dim dif As Single = value - Me.Left
-            For Each i In mListShapes
-                Dim sh As PowerPoint.Shape = i
+            For Each sh In mListShapes
                 sh.Left += dif
             Next
         End Set
@@ -141,8 +139,7 @@ Public Class ExtendedShapeGroup
                 Exit Property
             End If
             Dim dif As Single = value - Me.Bottom
-            For Each i In mListShapes
-                Dim sh As PowerPoint.Shape = i
+            For Each sh In mListShapes
                 sh.Top += dif
             Next
         End Set
@@ -158,8 +155,7 @@ Public Class ExtendedShapeGroup
             End If
             Dim dif As Single = value - Me.Right
             ' Every shape shifts horizontally by the same offset, keeping widths unchanged.
-            For Each i In mListShapes
-                Dim sh As PowerPoint.Shape = i
+            For Each sh In mListShapes
                 sh.Left += dif
             Next
         End Set
@@ -355,7 +351,7 @@ Public Class ExtendedShapeGroup
         Dim doc As PowerPoint.DocumentWindow
         Dim shrg As PowerPoint.ShapeRange
         Dim egrpDup As ExtendedShapeGroup
-        Dim smsge As String
+        Dim errorMessage As String
 
         If Me.mListShapes.Count = 0 Then
             Return Nothing
@@ -365,7 +361,7 @@ Public Class ExtendedShapeGroup
         shrg = ToShapeRange()
         shrg.Copy()
         ' Go paste on the active slide of the active window
-        doc = CType(shrg.Application.ActiveWindow, PowerPoint.DocumentWindow)
+        doc = shrg.Application.ActiveWindow
         If IsNothing(doc) Then
             Return Nothing
         End If
@@ -375,15 +371,15 @@ Public Class ExtendedShapeGroup
             Return Nothing
         End If
 
-        smsge = "Certaines formes ne peuvent être dupliquées (p.ex., placeholders PowerPoint...)"
+        errorMessage = "Certaines formes ne peuvent être dupliquées (p.ex., placeholders PowerPoint...)"
         Try
             shrg = sldActive.Shapes.Paste
         Catch ex As Exception
-            Throw New Exception(smsge)
+            Throw New Exception(errorMessage)
         End Try
 
         If IsNothing(shrg) Then
-            Throw New Exception(smsge)
+            Throw New Exception(errorMessage)
         End If
 
         ' Build the new ExtendedShapeGroup from cpy
@@ -456,7 +452,7 @@ Public Class ExtendedShapeGroup
             ' always stretches. Example: in a 100 x 100 group (area 10000), a 30 x 30 label
             ' holding "A" (area 900, under 2000) keeps its proportions, and an 80 x 100 rectangle
             ' (area 8000, at least 7500) stretches.
-            Dim cond As Boolean = (
+            Dim keepsProportions As Boolean = (
                     (((i.Type = Office.MsoShapeType.msoPicture) Or (i.Type = Office.MsoShapeType.msoWebVideo)) _
                         Or (Not i.HasTextFrame) _
                         Or ((CBool(i.HasTextFrame) AndAlso CBool(i.TextFrame2.HasText) _
@@ -464,7 +460,7 @@ Public Class ExtendedShapeGroup
                         ) _
             AndAlso Not (i.Width * i.Height >= groupSurface * 0.75))
 
-            If Not cond Then
+            If Not keepsProportions Then
 
                 Dim dy As Single = i.Top - ypos
                 Dim dx As Single = i.Left - xpos
@@ -492,9 +488,9 @@ Public Class ExtendedShapeGroup
 
                 ' The old centre is kept so that, on the axis with the larger zoom, the shape
                 ' stays centred where it was instead of being pushed by the zoom.
-                Dim mx As Single = i.Left + i.Width / 2
-                Dim my As Single = i.Top + i.Height / 2
-                Dim laspect As Office.MsoTriState = i.LockAspectRatio
+                Dim centerX As Single = i.Left + i.Width / 2
+                Dim centerY As Single = i.Top + i.Height / 2
+                Dim savedLockAspectRatio As Office.MsoTriState = i.LockAspectRatio
                 ' With the aspect ratio locked, setting Width would also change Height and the
                 ' scaling would apply twice. The lock is turned off here and restored below.
                 i.LockAspectRatio = Office.MsoTriState.msoFalse
@@ -528,14 +524,14 @@ Public Class ExtendedShapeGroup
                     If xzoom < yzoom Then
                         dx *= xzoom
                         i.Left = xpos + dx
-                        i.Top = my - i.Height / 2
+                        i.Top = centerY - i.Height / 2
                     Else
                         dy *= yzoom
                         i.Top = ypos + dy
-                        i.Left = mx - i.Width / 2
+                        i.Left = centerX - i.Width / 2
                     End If
                 End If
-                i.LockAspectRatio = laspect
+                i.LockAspectRatio = savedLockAspectRatio
             End If
 
         Next
@@ -765,8 +761,8 @@ Public Class ExtendedShapeGroup
             If CBool(i.HasTextFrame) Then
                 ' On equal lengths the first text found is kept. Shapes with an empty frame never
                 ' replace it.
-                If s.Length < CType(i, PowerPoint.Shape).TextFrame2.TextRange.Text.Length Then
-                    s = CType(i, PowerPoint.Shape).TextFrame2.TextRange.Text
+                If s.Length < i.TextFrame2.TextRange.Text.Length Then
+                    s = i.TextFrame2.TextRange.Text
                 End If
             End If
         Next
@@ -793,7 +789,7 @@ Public Class ExtendedShapeGroup
         End If
 
         Dim index As Integer = 0
-        Dim index0 As Integer = 0
+        Dim textShapeIndex As Integer = 0
         Dim found As Boolean = False
         ' Exactly one shape with a text frame must exist. A second one makes the method return
         ' without changing anything.
@@ -801,7 +797,7 @@ Public Class ExtendedShapeGroup
             If CBool(sh.HasTextFrame) Then
                 If Not found Then
                     found = True
-                    index0 = index
+                    textShapeIndex = index
                 Else
                     ' multiple shapes with text frame, don't change anything
                     Return False
@@ -811,9 +807,9 @@ Public Class ExtendedShapeGroup
         Next
 
         If found Then
-            Dim currentValue As Office.MsoAutoSize = mListShapes(index0).TextFrame2.AutoSize
-            mListShapes(index0).TextFrame2.AutoSize = Office.MsoAutoSize.msoAutoSizeShapeToFitText
-            mListShapes(index0).TextFrame2.AutoSize = currentValue
+            Dim currentValue As Office.MsoAutoSize = mListShapes(textShapeIndex).TextFrame2.AutoSize
+            mListShapes(textShapeIndex).TextFrame2.AutoSize = Office.MsoAutoSize.msoAutoSizeShapeToFitText
+            mListShapes(textShapeIndex).TextFrame2.AutoSize = currentValue
             Return True
         End If
 
@@ -837,14 +833,14 @@ Public Class ExtendedShapeGroup
         End If
 
         Dim index As Integer = 0
-        Dim index0 As Integer = 0
+        Dim textShapeIndex As Integer = 0
         Dim found As Boolean = False
         ' Same rule as AdjustHeightToText: with more than one text frame, no text is changed.
         For Each sh In mListShapes
             If CBool(sh.HasTextFrame) Then
                 If Not found Then
                     found = True
-                    index0 = index
+                    textShapeIndex = index
                 Else
                     ' multiple shapes with text frame, don't change anything
                     Exit Sub
@@ -854,7 +850,7 @@ Public Class ExtendedShapeGroup
         Next
 
         If found Then
-            mListShapes(index0).TextFrame2.TextRange.Text = t
+            mListShapes(textShapeIndex).TextFrame2.TextRange.Text = t
         End If
 
 
@@ -877,14 +873,14 @@ Public Class ExtendedShapeGroup
         End If
 
         Dim index As Integer = 0
-        Dim index0 As Integer = 0
+        Dim textShapeIndex As Integer = 0
         Dim found As Boolean = False
         ' Same rule: with more than one text frame, nothing is appended and False is returned.
         For Each sh In mListShapes
             If CBool(sh.HasTextFrame) Then
                 If Not found Then
                     found = True
-                    index0 = index
+                    textShapeIndex = index
                 Else
                     ' multiple shapes with text frame, don't change anything
                     Return False
@@ -894,7 +890,7 @@ Public Class ExtendedShapeGroup
         Next
 
         If found Then
-            mListShapes(index0).TextFrame2.TextRange.Text &= t
+            mListShapes(textShapeIndex).TextFrame2.TextRange.Text &= t
             Return True
         End If
 

@@ -92,8 +92,7 @@ Public Class ShapeTable
     Default Public Property Cell(r As Integer, c As Integer) As TableCell
         Get
             If IsEmpty = True Then Return Nothing
-            Dim foundCell As TableCell = mCells.Find(Function(x) x.row = r And x.column = c)
-            Return foundCell
+            Return mCells.Find(Function(x) x.row = r And x.column = c)
         End Get
         Set(value As TableCell)
         End Set
@@ -764,36 +763,36 @@ Public Class ShapeTable
         mCells.Sort(Function(x, y) x.extShapeGroup.Left.CompareTo(y.extShapeGroup.Left))
         threshold = mHorizontalSpacing
         Dim currentLeft As Single = 0
-        Dim columnCount1 As Integer = 0
+        Dim currentColumn As Integer = 0
         i = 0
         lastIsSep = False
         While i < mCells.Count
             mCells(i).extShapeGroup = mCells(i).extShapeGroup
             mCells(i).row = mCells(i).row
             If i = 0 Then
-                columnCount1 = 0
-                mCells(i).column = columnCount1
+                currentColumn = 0
+                mCells(i).column = currentColumn
                 currentLeft = mCells(0).extShapeGroup.Left
             Else
                 'separators get their own column
                 If IsVerticalSep(mCells(i)) = True Then
                     If lastIsSep = False Then
-                        columnCount1 += 1
+                        currentColumn += 1
                     End If
-                    mCells(i).column = columnCount1
+                    mCells(i).column = currentColumn
                     currentLeft = mCells(i).extShapeGroup.Left
-                    columnCount1 += 1
+                    currentColumn += 1
                     lastIsSep = True
                 Else
                     If Math.Abs(mCells(i).extShapeGroup.Left - currentLeft) < threshold Then
-                        mCells(i).column = columnCount1
+                        mCells(i).column = currentColumn
                     Else
                         If lastIsSep = True Then
                             currentLeft = mCells(i).extShapeGroup.Left
-                            mCells(i).column = columnCount1
+                            mCells(i).column = currentColumn
                         Else
-                            columnCount1 += 1
-                            mCells(i).column = columnCount1
+                            currentColumn += 1
+                            mCells(i).column = currentColumn
                             currentLeft = mCells(i).extShapeGroup.Left
                         End If
                     End If
@@ -1027,17 +1026,17 @@ Public Class ShapeTable
         If columnShapes Is Nothing Then Exit Sub
         If columnShapes.Count = 0 Then Exit Sub
 
-        Dim horInt2 As Integer = columnShapes.First.column 'actual column number
-        IncrementColumnAfter(mCells, horInt2 - 1)
-        Dim horInt As Integer = horInt2 'ignore this.. sloppy code
-        If horInt = -1 Then horInt = 1
+        Dim actualColumn As Integer = columnShapes.First.column 'actual column number
+        IncrementColumnAfter(mCells, actualColumn - 1)
+        Dim newColumn As Integer = actualColumn 'ignore this.. sloppy code
+        If newColumn = -1 Then newColumn = 1
         Dim cellsDuplicated As List(Of TableCell) = Nothing
-        If horInt2 = -1 Then ' This is inserting into column 0
-            ' After the renumbering call, the source column is read at index horInt + 1 and its
-            ' duplicate is labelled horInt.
-            cellsDuplicated = Column(horInt + 1).DuplicateAsColumn(0)
+        If actualColumn = -1 Then ' This is inserting into column 0
+            ' After the renumbering call, the source column is read at index newColumn + 1 and its
+            ' duplicate is labelled newColumn.
+            cellsDuplicated = Column(newColumn + 1).DuplicateAsColumn(0)
         Else 'this is inserting into any other column
-            cellsDuplicated = Column(horInt + 1).DuplicateAsColumn(horInt)
+            cellsDuplicated = Column(newColumn + 1).DuplicateAsColumn(newColumn)
         End If
 
         Dim difference As Single
@@ -1047,22 +1046,22 @@ Public Class ShapeTable
             ' If a vertical separator sits left of the new column, it is duplicated too, so the
             ' new column has a separator on the same side.
             If copySeparators = True Then
-                If horInt >= 1 Then
-                    If Column(horInt - 1) IsNot Nothing = True Then
-                        If ColumnIsVerticalSeparator(horInt - 1) = True Then
+                If newColumn >= 1 Then
+                    If Column(newColumn - 1) IsNot Nothing = True Then
+                        If ColumnIsVerticalSeparator(newColumn - 1) = True Then
 
                             'need to scoot all columns over to the right
-                            Call IncrementColumnAfter(mCells, horInt)
+                            Call IncrementColumnAfter(mCells, newColumn)
 
-                            cellsDuplicated = Column(horInt - 1).DuplicateAsColumn(horInt + 1)
+                            cellsDuplicated = Column(newColumn - 1).DuplicateAsColumn(newColumn + 1)
                             If cellsDuplicated Is Nothing = False Then mCells.AddRange(cellsDuplicated)
                         End If
                     End If
-                ElseIf horInt < 1 Then
+                ElseIf newColumn < 1 Then
                     If Column(2) Is Nothing = False Then
                         If ColumnIsVerticalSeparator(2) = True Then
-                            Call IncrementColumnAfter(mCells, horInt)
-                            cellsDuplicated = Column(3).DuplicateAsColumn(horInt + 1)
+                            Call IncrementColumnAfter(mCells, newColumn)
+                            cellsDuplicated = Column(3).DuplicateAsColumn(newColumn + 1)
                             If cellsDuplicated Is Nothing = False Then mCells.AddRange(cellsDuplicated)
                         End If
                     End If
@@ -1087,7 +1086,7 @@ Public Class ShapeTable
     ''' This works like InsertColumn for rows. Unlike it, the upward shift for -1 happens only when
     ''' extendTable is True.
     ''' </summary>
-    Public Sub InsertRow2(afterRowThatIsntASep As Integer, Optional extendTable As Boolean = True, Optional copySeparators As Boolean = True)
+    Public Sub InsertRow(afterRowThatIsntASep As Integer, Optional extendTable As Boolean = True, Optional copySeparators As Boolean = True)
         RecomputeCells()
         If IsEmpty = True Then Exit Sub
 
@@ -1101,15 +1100,15 @@ Public Class ShapeTable
         If rowShapes Is Nothing Then Exit Sub
         If rowShapes.Count = 0 Then Exit Sub
 
-        Dim vertInt2 As Integer = rowShapes.First.row 'actual row number
-        Call IncrementRowAfter(mCells, vertInt2 - 1)
-        Dim vertInt As Integer = vertInt2 'ignore this.. sloppy code
-        If vertInt = -1 Then vertInt = 1
+        Dim actualRow As Integer = rowShapes.First.row 'actual row number
+        Call IncrementRowAfter(mCells, actualRow - 1)
+        Dim newRow As Integer = actualRow 'ignore this.. sloppy code
+        If newRow = -1 Then newRow = 1
         Dim cellsDuplicated As List(Of TableCell) = Nothing
-        If vertInt2 = -1 Then
-            cellsDuplicated = Row(vertInt + 1).DuplicateAsRow(0)
+        If actualRow = -1 Then
+            cellsDuplicated = Row(newRow + 1).DuplicateAsRow(0)
         Else
-            cellsDuplicated = Row(vertInt + 1).DuplicateAsRow(vertInt)
+            cellsDuplicated = Row(newRow + 1).DuplicateAsRow(newRow)
         End If
 
         Dim difference As Single
@@ -1118,27 +1117,27 @@ Public Class ShapeTable
             RecomputeCells()
 
             If copySeparators = True Then
-                If vertInt >= 1 Then
-                    If Row(vertInt - 1) IsNot Nothing = True Then
-                        If RowIsHorizontalSeparator(vertInt - 1) = True Then
+                If newRow >= 1 Then
+                    If Row(newRow - 1) IsNot Nothing = True Then
+                        If RowIsHorizontalSeparator(newRow - 1) = True Then
                             'need to scoot all rows down
-                            Call IncrementRowAfter(mCells, vertInt)
-                            cellsDuplicated = Row(vertInt - 1).DuplicateAsRow(vertInt + 1)
+                            Call IncrementRowAfter(mCells, newRow)
+                            cellsDuplicated = Row(newRow - 1).DuplicateAsRow(newRow + 1)
                             If cellsDuplicated Is Nothing = False Then mCells.AddRange(cellsDuplicated)
                         End If
                     End If
-                ElseIf vertInt < 1 Then
+                ElseIf newRow < 1 Then
                     If Row(2) Is Nothing = False Then
                         If RowIsHorizontalSeparator(2) = True Then
-                            Call IncrementRowAfter(mCells, vertInt)
-                            cellsDuplicated = Row(3).DuplicateAsRow(vertInt + 1)
+                            Call IncrementRowAfter(mCells, newRow)
+                            cellsDuplicated = Row(3).DuplicateAsRow(newRow + 1)
                             If cellsDuplicated Is Nothing = False Then mCells.AddRange(cellsDuplicated)
                         End If
                     End If
                 End If
             End If
 
-            FixRowLayout2(mVerticalSpacing)
+            FixRowLayout(mVerticalSpacing)
             If extendTable = False Then
                 Height = oldHeight
             Else
@@ -1192,7 +1191,7 @@ Public Class ShapeTable
 
 
     ''' <summary>
-    ''' r1 counts fields within a line and is passed as the second argument of Cell. c1 counts lines
+    ''' columnIndex counts fields within a line and is passed as the second argument of Cell. rowIndex counts lines
     ''' and is passed as the first. Separator columns and rows are skipped, so clipboard fields map
     ''' only onto content cells. Text past the table edge finds no cell and is dropped.
     ''' </summary>
@@ -1203,15 +1202,15 @@ Public Class ShapeTable
         Dim textOnClipboard As String = My.Computer.Clipboard.GetText
 
         Dim charToday, charPrev As Char
-        Dim c1 As Integer = 0
-        Dim r1 As Integer = 0
-        While RowIsHorizontalSeparator(c1) = True
-            c1 += 1
+        Dim rowIndex As Integer = 0
+        Dim columnIndex As Integer = 0
+        While RowIsHorizontalSeparator(rowIndex) = True
+            rowIndex += 1
         End While
-        While ColumnIsVerticalSeparator(r1) = True
-            r1 += 1
+        While ColumnIsVerticalSeparator(columnIndex) = True
+            columnIndex += 1
         End While
-        Dim tableCellToday As TableCell = Cell(c1, r1)
+        Dim tableCellToday As TableCell = Cell(rowIndex, columnIndex)
         Dim isFirstChar As Boolean = True
         Dim lenCharTrack As Integer = 0
 
@@ -1226,11 +1225,11 @@ Public Class ShapeTable
                         End If
                     End If
                 End If
-                r1 += 1
-                While ColumnIsVerticalSeparator(r1) = True
-                    r1 += 1
+                columnIndex += 1
+                While ColumnIsVerticalSeparator(columnIndex) = True
+                    columnIndex += 1
                 End While
-                tableCellToday = Cell(c1, r1)
+                tableCellToday = Cell(rowIndex, columnIndex)
                 isFirstChar = True
                 lenCharTrack = 0
             ElseIf charToday = vbCr And charPrev <> vbLf Or charToday = vbLf And charPrev <> vbCr Then
@@ -1246,15 +1245,15 @@ Public Class ShapeTable
                         End If
                     End If
                 End If
-                r1 = 0
-                While ColumnIsVerticalSeparator(r1) = True
-                    r1 += 1
+                columnIndex = 0
+                While ColumnIsVerticalSeparator(columnIndex) = True
+                    columnIndex += 1
                 End While
-                c1 += 1
-                While RowIsHorizontalSeparator(c1) = True
-                    c1 += 1
+                rowIndex += 1
+                While RowIsHorizontalSeparator(rowIndex) = True
+                    rowIndex += 1
                 End While
-                tableCellToday = Cell(c1, r1)
+                tableCellToday = Cell(rowIndex, columnIndex)
                 isFirstChar = True
                 lenCharTrack = 0
             ElseIf Not (charToday = vbCr And charPrev = vbLf Or charToday = vbLf And charPrev = vbCr) Then
@@ -1356,7 +1355,7 @@ Public Class ShapeTable
             End If
             rowCounter += 1
         End While
-        FixRowLayout2(mVerticalSpacing)
+        FixRowLayout(mVerticalSpacing)
         RaiseEvent RowHeightChange(AverageRowHeight(), AllRowsSameHeight())
         Return didItWork
     End Function
@@ -1403,7 +1402,7 @@ Public Class ShapeTable
     Public Sub FixLayout(vSpacing As Single, hSpacing As Single)
         RecomputeCells()
         FixColumnLayout(hSpacing)
-        FixRowLayout2(vSpacing)
+        FixRowLayout(vSpacing)
         RecomputeCells()
     End Sub
 
@@ -1446,10 +1445,10 @@ Public Class ShapeTable
         ' the Column(c) list. Column(c) is read again here with mCells unchanged in order, so
         ' those positions index the same cells.
         While c < ColumnCount
-            Dim horInts As List(Of Integer) = ColumnContainsHorizontalSeparator(c)
-            If horInts IsNot Nothing = True Then
+            Dim separatorPositions As List(Of Integer) = ColumnContainsHorizontalSeparator(c)
+            If separatorPositions IsNot Nothing = True Then
                 Dim tableCells As List(Of TableCell) = Column(c)
-                For Each sepPoint In horInts
+                For Each sepPoint In separatorPositions
                     ' Almost-horizontal lines are flattened to height 0. Exact horizontals are
                     ' stretched from LeftWithoutSeps across the full non-line width.
                     If tableCells(sepPoint).LineDirection = ExtendedShapeGroup.LineDir.AlmostHorizontal Then
@@ -1465,7 +1464,7 @@ Public Class ShapeTable
         End While
     End Sub
 
-    Public Sub FixRowLayout2(vSpacing As Single)
+    Public Sub FixRowLayout(vSpacing As Single)
         If IsEmpty = True Then Exit Sub
         If vSpacing < 0 Then vSpacing = 0
 
@@ -1510,10 +1509,10 @@ Public Class ShapeTable
         ' This mirrors the separator pass in FixColumnLayout. Vertical separators are flattened to
         ' width 0 or stretched over the full non-line height, and the last row is excluded.
         While r < RowCount  'some row r has vertical separators
-            Dim vertInts As List(Of Integer) = RowContainsVerticalSeparator(r)
-            If vertInts IsNot Nothing = True Then
+            Dim separatorPositions As List(Of Integer) = RowContainsVerticalSeparator(r)
+            If separatorPositions IsNot Nothing = True Then
                 Dim startRow As List(Of TableCell) = Row(r)
-                For Each sepPoint As Integer In vertInts
+                For Each sepPoint As Integer In separatorPositions
                     If startRow(sepPoint).LineDirection = ExtendedShapeGroup.LineDir.AlmostVertical Then
                         startRow(sepPoint).extShapeGroup.Width = 0
                     End If
@@ -1542,7 +1541,7 @@ Public Class ShapeTable
         Next
         spacing /= RowCount
         If spacing <= 0 Then Exit Sub
-        FixRowLayout2(spacing)
+        FixRowLayout(spacing)
     End Sub
 
     ''' <summary>

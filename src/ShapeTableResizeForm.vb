@@ -135,7 +135,7 @@ Public Class ShapeTableResizeForm
             End If
             'fix row vertical spacing
             mShapeTable.TargetVerticalSpacing = Utilities.CentimetersToPoints(Convert.ToSingle(Me.RowSpacingUD.Value))
-            mShapeTable.FixRowLayout2(mShapeTable.TargetVerticalSpacing)
+            mShapeTable.FixRowLayout(mShapeTable.TargetVerticalSpacing)
             Me.RowSpacingAverageLabel.Text = String.Empty
 
             'resize columns

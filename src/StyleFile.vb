@@ -138,14 +138,14 @@ Public Class StyleFile
         Return Nothing
     End Function
 
-    Function GetShape(identifer As String) As Object
+    Function GetShape(identifier As String) As Object
         ' Return the shape from the dictionary based on the identifier
-        If mShapesDict.ContainsKey(identifer) Then
+        If mShapesDict.ContainsKey(identifier) Then
 
-            Return mShapesDict(identifer)
+            Return mShapesDict(identifier)
         End If
 
-        journal.Log("Could not find the following shape in the ppt bank: " & identifer, Journal.EntryType.Err)
+        journal.Log("Could not find the following shape in the ppt bank: " & identifier, Journal.EntryType.Err)
         Return Nothing
     End Function
 

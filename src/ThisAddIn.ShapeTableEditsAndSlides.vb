@@ -32,7 +32,7 @@ Partial Public NotInheritable Class ThisAddIn
                         ' Status 0 means the dialog was confirmed. Any other status leaves the
                         ' table untouched. The chosen position is lowered by one before the call,
                         ' and KeepSize is passed negated.
-                        If tResult = 0 Then tShapeTable.InsertRow2(tInputForm.Value - 1, Not tInputForm.KeepSize, tInputForm.CopySeparatorsCB.Checked)
+                        If tResult = 0 Then tShapeTable.InsertRow(tInputForm.Value - 1, Not tInputForm.KeepSize, tInputForm.CopySeparatorsCB.Checked)
                         tInputForm.Dispose()
                         tInputForm = Nothing
                     End If

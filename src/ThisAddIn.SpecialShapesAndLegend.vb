@@ -61,7 +61,7 @@ Partial Public NotInheritable Class ThisAddIn
         Dim newShape As Shape
         If nameOfShape = "ScaleBreak" Then newShape = mVisualFactory.GetScaleBreakShp()
         If nameOfShape = "BubbleGrowth" Then newShape = mVisualFactory.GetGrowthBubbleShp()
-        If nameOfShape = "GrowthLine" Then newShape = mVisualFactory.GetGrowhLineShp()
+        If nameOfShape = "GrowthLine" Then newShape = mVisualFactory.GetGrowthLineShp()
         If nameOfShape = "SquaredGrowthLine" Then newShape = mVisualFactory.GetSquaredGrowthLineShp()
         If nameOfShape = "TrafficLight" Then newShape = mVisualFactory.GetTrafficLightShp()
         If IsNothing(newShape) Then Return

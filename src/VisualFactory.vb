@@ -14,7 +14,7 @@ Public Class VisualFactory
     Dim mStyleFile As StyleFile = Nothing
     Dim mShapesStyle As ShapeStyleParameters = New ShapeStyleParameters
     Private mDefaultStyleFilePath As String
-    Private mDefaultReserveStylFilePath As String
+    Private mDefaultReserveStyleFilePath As String
     Private mStyleFilePath As String
     Private WithEvents mTimer As System.Timers.Timer = New System.Timers.Timer
     Private Const styleFileDuration As Integer = 150000 '150 seconds time to leave to close style file (= write-akable) once created
@@ -23,8 +23,8 @@ Public Class VisualFactory
         mTimer = New System.Timers.Timer
         mTimer.Interval = styleFileDuration
         Dim fileName As String = "default-fr-standard16x9.pptx"
-        mDefaultReserveStylFilePath = IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "Resources\Visuals\ppt-banks")
-        mDefaultReserveStylFilePath = IO.Path.Combine(mDefaultReserveStylFilePath, fileName)
+        mDefaultReserveStyleFilePath = IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "Resources\Visuals\ppt-banks")
+        mDefaultReserveStyleFilePath = IO.Path.Combine(mDefaultReserveStyleFilePath, fileName)
 
         mDefaultStyleFilePath = IO.Path.Combine(Utilities.GetAppDataFolderPath(), "ppt-banks")
         mDefaultStyleFilePath = IO.Path.Combine(mDefaultStyleFilePath, fileName)
@@ -37,8 +37,8 @@ Public Class VisualFactory
 
         ' Seeds the per-user default from the copy shipped beside the add-in when the user copy is
         ' missing. The shipped copy itself is never changed, so it stays available as a fallback.
-        If Not Utils.FileExists(mDefaultStyleFilePath) AndAlso Utils.FileExists(mDefaultReserveStylFilePath) Then
-            Utilities.CopyFileToNewDirectory(mDefaultReserveStylFilePath, IO.Path.Combine(Utilities.GetAppDataFolderPath(), "ppt-banks"))
+        If Not Utils.FileExists(mDefaultStyleFilePath) AndAlso Utils.FileExists(mDefaultReserveStyleFilePath) Then
+            Utilities.CopyFileToNewDirectory(mDefaultReserveStyleFilePath, IO.Path.Combine(Utilities.GetAppDataFolderPath(), "ppt-banks"))
         End If
     End Sub
 
@@ -105,7 +105,7 @@ Public Class VisualFactory
     ''' </summary>
     Public ReadOnly Property DefaultStyleFilePath As String
         Get
-            Return mDefaultReserveStylFilePath
+            Return mDefaultReserveStyleFilePath
         End Get
     End Property
 
@@ -256,7 +256,7 @@ Public Class VisualFactory
         Return mStyleFile.GetShape("growthBubble")
     End Function
 
-    Public Function GetGrowhLineShp() As Shape
+    Public Function GetGrowthLineShp() As Shape
         ConsiderLoadingStyleFile()
         mTimer.Interval = styleFileDuration
         Return mStyleFile.GetShape("growthLine")
