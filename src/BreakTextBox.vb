@@ -15,7 +15,7 @@ Public Class BreakTextBox
         InitializeComponent()
         status = FormResults.proceed
         If IsArray(paragraphCountOfEachIndent) Then
-            Dim arrayLength = Utils.ArrayLenght(paragraphCountOfEachIndent)
+            Dim arrayLength = Utils.ArrayLength(paragraphCountOfEachIndent)
             ' Arrays of any other length are ignored, so every level previews zero boxes.
             If arrayLength = 10 Then
                 countOfEachIndent = paragraphCountOfEachIndent

@@ -36,20 +36,20 @@ Public Class ColorBoldedTextForm
     Private Sub UpdateSampleColors()
         ' Samples come only from the first slide's theme, so slides using another theme are not
         ' reflected.
-        Dim activePresCollSch As ThemeColorScheme = Globals.ThisAddIn.Application.ActivePresentation.Slides(1).ThemeColorScheme
+        Dim themeColorScheme As ThemeColorScheme = Globals.ThisAddIn.Application.ActivePresentation.Slides(1).ThemeColorScheme
         Dim tColor As ThemeColor
 
-        tColor = activePresCollSch.Colors(MsoThemeColorSchemeIndex.msoThemeAccent1)
+        tColor = themeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent1)
         ColorBoxLabel1.BackColor = ThemeColorToDrawingColor(tColor)
-        tColor = activePresCollSch.Colors(MsoThemeColorSchemeIndex.msoThemeAccent2)
+        tColor = themeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent2)
         ColorBoxLabel2.BackColor = ThemeColorToDrawingColor(tColor)
-        tColor = activePresCollSch.Colors(MsoThemeColorSchemeIndex.msoThemeAccent3)
+        tColor = themeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent3)
         ColorBoxLabel3.BackColor = ThemeColorToDrawingColor(tColor)
-        tColor = activePresCollSch.Colors(MsoThemeColorSchemeIndex.msoThemeAccent4)
+        tColor = themeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent4)
         ColorBoxLabel4.BackColor = ThemeColorToDrawingColor(tColor)
-        tColor = activePresCollSch.Colors(MsoThemeColorSchemeIndex.msoThemeAccent5)
+        tColor = themeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent5)
         ColorBoxLabel5.BackColor = ThemeColorToDrawingColor(tColor)
-        tColor = activePresCollSch.Colors(MsoThemeColorSchemeIndex.msoThemeAccent6)
+        tColor = themeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent6)
         ColorBoxLabel6.BackColor = ThemeColorToDrawingColor(tColor)
     End Sub
     Private Function ThemeColorToDrawingColor(ByVal sourceColor As ThemeColor) As Drawing.Color

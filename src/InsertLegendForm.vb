@@ -79,13 +79,13 @@ Public Class InsertLegendForm
     End Function
 
     Public Function GetTexts() As String()
-        Dim arr As String() = New String(4) {}
-        arr(0) = Nothing '(no texts for row 0, for the titles in the graph row)
-        arr(1) = contentTB1.Text
-        arr(2) = contentTB2.Text
-        arr(3) = contentTB3.Text
-        arr(4) = contentTB4.Text
-        Return arr
+        Dim texts As String() = New String(4) {}
+        texts(0) = Nothing '(no texts for row 0, for the titles in the graph row)
+        texts(1) = contentTB1.Text
+        texts(2) = contentTB2.Text
+        texts(3) = contentTB3.Text
+        texts(4) = contentTB4.Text
+        Return texts
     End Function
 
     Public Function GetNextAction() As FormResult

@@ -4,7 +4,7 @@ Public Class ProgressForm
         proceed
         halt
     End Enum
-    Sub New(what As String, whyItsLong As String, lenght As Integer)
+    Sub New(what As String, whyItsLong As String, maximum As Integer)
         ' This call is required by the designer.
         InitializeComponent()
 
@@ -12,7 +12,7 @@ Public Class ProgressForm
         status = FormStatus.proceed
         WhyItsLongLabel.Text = whyItsLong
         WhatLabel.Text = what
-        ProgressBar.Maximum = lenght
+        ProgressBar.Maximum = maximum
         ProgressBar.Value = 0
     End Sub
 

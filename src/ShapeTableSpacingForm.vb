@@ -11,31 +11,31 @@ Public Class ShapeTableSpacingForm
 
         ' The settings hold points and the controls centimetres, so each range is checked in
         ' centimetres.
-        Dim columnSpacing As Single = My.Settings.stColumnSpacing
+        Dim spacing As Single = My.Settings.stColumnSpacing
 
-        If Utilities.PointToCentimeters(columnSpacing) < CSng(ColumnSpacingUD.Minimum) Then
-            columnSpacing = Globals.ThisAddIn.DefaultStColumnSpacing
+        If Utilities.PointToCentimeters(spacing) < CSng(ColumnSpacingUD.Minimum) Then
+            spacing = Globals.ThisAddIn.DefaultStColumnSpacing
         End If
 
-        If Utilities.PointToCentimeters(columnSpacing) > CSng(ColumnSpacingUD.Maximum) Then
-            columnSpacing = Globals.ThisAddIn.DefaultStColumnSpacing
+        If Utilities.PointToCentimeters(spacing) > CSng(ColumnSpacingUD.Maximum) Then
+            spacing = Globals.ThisAddIn.DefaultStColumnSpacing
         End If
 
         ' Setting Value outside Minimum to Maximum throws, so the converted setting or default
         ' must land within the control's range.
-        ColumnSpacingUD.Value = CDec(Utilities.PointToCentimeters(columnSpacing))
+        ColumnSpacingUD.Value = CDec(Utilities.PointToCentimeters(spacing))
 
-        columnSpacing = My.Settings.stRowSpacing
+        spacing = My.Settings.stRowSpacing
 
-        If Utilities.PointToCentimeters(columnSpacing) < CSng(RowSpacingUD.Minimum) Then
-            columnSpacing = Globals.ThisAddIn.DefaultStRowSpacing
+        If Utilities.PointToCentimeters(spacing) < CSng(RowSpacingUD.Minimum) Then
+            spacing = Globals.ThisAddIn.DefaultStRowSpacing
         End If
 
-        If Utilities.PointToCentimeters(columnSpacing) > CSng(RowSpacingUD.Maximum) Then
-            columnSpacing = Globals.ThisAddIn.DefaultStRowSpacing
+        If Utilities.PointToCentimeters(spacing) > CSng(RowSpacingUD.Maximum) Then
+            spacing = Globals.ThisAddIn.DefaultStRowSpacing
         End If
 
-        RowSpacingUD.Value = CDec(Utilities.PointToCentimeters(columnSpacing))
+        RowSpacingUD.Value = CDec(Utilities.PointToCentimeters(spacing))
 
     End Sub
 

@@ -39,10 +39,10 @@ Partial Public NotInheritable Class ThisAddIn
 				' Coordinates are slide points, but the shape is centered afterward, so they fix
 				' only size and proportions. The cross spans x 305 to 333 and y 137 to 164,
 				' symmetric about (319, 150.5).
-				Dim lastX As Single = 333
-				Dim lastY As Single = 140.2416
+				Dim startX As Single = 333
+				Dim startY As Single = 140.2416
 
-				Dim ff = CType(doc.View.Slide, Slide).Shapes.BuildFreeform(MsoEditingType.msoEditingAuto, lastX, lastY)
+				Dim ff = CType(doc.View.Slide, Slide).Shapes.BuildFreeform(MsoEditingType.msoEditingAuto, startX, startY)
 
 				ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 329.6384, 137)
 				ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 319, 147.2585)
@@ -81,14 +81,14 @@ Partial Public NotInheritable Class ThisAddIn
 
 			Log("CreateEmptyArrow", Journal.EntryType.Telemetry)
 
-			Const width As Single = 496.9431 'using estimated slide width, not exact from powerpoint
-			Const height As Single = 229.8874
+			Const startX As Single = 496.9431 'using estimated slide startX, not exact from powerpoint
+			Const startY As Single = 229.8874
 
 			'see microsoft\CustomUI\ribbon_controls.vb 
 			'can even set every node if needed https://officeopenxml.com/drwSp-custGeom.php
 
 
-			Dim ff As FreeformBuilder = CType(doc.View.Slide, Slide).Shapes.BuildFreeform(MsoEditingType.msoEditingAuto, width, height)
+			Dim ff As FreeformBuilder = CType(doc.View.Slide, Slide).Shapes.BuildFreeform(MsoEditingType.msoEditingAuto, startX, startY)
 			' The shaft runs from y 229.8874 to 249.02 and the head from 220.7037 to 258.2037. The
 			' tip's y, 239.4537, is the midpoint of both, so the arrow is symmetric about its
 			' shaft.
@@ -99,7 +99,7 @@ Partial Public NotInheritable Class ThisAddIn
 			ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 510.4578, 249.02)
 			ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingAuto, 496.9431, 249.02)
 			' The last node repeats the start point, which closes the outline.
-			ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingAuto, width, height)
+			ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingAuto, startX, startY)
 			Dim s As Shape = ff.ConvertToShape()
 			CenterShapeOnSlide(s)
 

@@ -29,7 +29,7 @@ Partial Public NotInheritable Class ThisAddIn
         Dim lFlagsFolderPath As String
         Dim lCountry As String
         Dim lText As String
-        Dim lCountNoFlag As Integer
+        Dim lFlagCount As Integer
         Dim lDictionaryFilename As String = "countries.csv"
 
         ' The lookup file is read from Resources\Visuals under the add-in's base directory.
@@ -81,17 +81,17 @@ Partial Public NotInheritable Class ThisAddIn
         End If
 
         lCountry = ""
-        lCountNoFlag = 0
+        lFlagCount = 0
 
         If lDocWindow.Selection.Type = PPT.PpSelectionType.ppSelectionShapes Then
             Dim lCurrentShape As PPT.Shape
-            Dim lCty As String
+            Dim lCountryKey As String
             Dim lLanguage As Core.MsoLanguageID
             For Each lCurrentShape In lDocWindow.Selection.ShapeRange
 
                 ' Reset for every shape, so a shape that does not match never reuses the previous
                 ' shape's flag.
-                lCty = ""
+                lCountryKey = ""
                 lCountry = ""
 
                 If lCurrentShape.HasTextFrame Then
@@ -101,28 +101,28 @@ Partial Public NotInheritable Class ThisAddIn
                         ' the listed punctuation, trimmed, has inner spaces turned into hyphens
                         ' and has a few accented vowels folded. For example, "New Zealand,"
                         ' becomes "new-zealand".
-                        lCty = lCurrentShape.TextFrame2.TextRange.Text
-                        lCty = lCty.ToLower
-                        lCty = lCty.Replace("/", "")
-                        lCty = lCty.Replace("\", "")
-                        lCty = lCty.Replace("*", "")
-                        lCty = lCty.Replace(":", "")
-                        lCty = lCty.Replace("[", "")
-                        lCty = lCty.Replace("]", "")
-                        lCty = lCty.Replace("|", "")
-                        lCty = lCty.Replace(",", "")
-                        lCty = lCty.Replace(";", "")
-                        lCty = lCty.Replace("*", "")
-                        lCty = lCty.Replace("?", "")
+                        lCountryKey = lCurrentShape.TextFrame2.TextRange.Text
+                        lCountryKey = lCountryKey.ToLower
+                        lCountryKey = lCountryKey.Replace("/", "")
+                        lCountryKey = lCountryKey.Replace("\", "")
+                        lCountryKey = lCountryKey.Replace("*", "")
+                        lCountryKey = lCountryKey.Replace(":", "")
+                        lCountryKey = lCountryKey.Replace("[", "")
+                        lCountryKey = lCountryKey.Replace("]", "")
+                        lCountryKey = lCountryKey.Replace("|", "")
+                        lCountryKey = lCountryKey.Replace(",", "")
+                        lCountryKey = lCountryKey.Replace(";", "")
+                        lCountryKey = lCountryKey.Replace("*", "")
+                        lCountryKey = lCountryKey.Replace("?", "")
                         ' Trimming before spaces become hyphens keeps outer spaces from turning
                         ' into leading or trailing hyphens.
-                        lCty = lCty.Trim
-                        lCty = lCty.Replace(" ", "-")
-                        lCty = lCty.Replace("é", "e")
-                        lCty = lCty.Replace("è", "e")
-                        lCty = lCty.Replace("î", "i")
-                        lCty = lCty.Replace("ë", "e")
-                        lCty = lCty.Replace("ï", "i")
+                        lCountryKey = lCountryKey.Trim
+                        lCountryKey = lCountryKey.Replace(" ", "-")
+                        lCountryKey = lCountryKey.Replace("é", "e")
+                        lCountryKey = lCountryKey.Replace("è", "e")
+                        lCountryKey = lCountryKey.Replace("î", "i")
+                        lCountryKey = lCountryKey.Replace("ë", "e")
+                        lCountryKey = lCountryKey.Replace("ï", "i")
 
                         lLanguage = lCurrentShape.TextFrame2.TextRange.LanguageID
 
@@ -143,12 +143,12 @@ Partial Public NotInheritable Class ThisAddIn
                             lLanguage = Core.MsoLanguageID.msoLanguageIDFrenchSenegal Or
                             lLanguage = Core.MsoLanguageID.msoLanguageIDFrenchWestIndies Or
                             lLanguage = Core.MsoLanguageID.msoLanguageIDSwissFrench Then
-                            If lFrToFlagDictionary.ContainsKey(lCty) Then
-                                lCountry = lFrToFlagDictionary(lCty)
+                            If lFrToFlagDictionary.ContainsKey(lCountryKey) Then
+                                lCountry = lFrToFlagDictionary(lCountryKey)
                             End If
                         Else
-                            If lEngToFlagDictionary.ContainsKey(lCty) Then
-                                lCountry = lEngToFlagDictionary(lCty)
+                            If lEngToFlagDictionary.ContainsKey(lCountryKey) Then
+                                lCountry = lEngToFlagDictionary(lCountryKey)
                             End If
                         End If
                     End If
@@ -179,15 +179,15 @@ Partial Public NotInheritable Class ThisAddIn
                                 ' to its left. A 30-point-wide flag next to a shape at left 200
                                 ' lands at left 155.
                                 lCurrentPicture.Left = lCurrentShape.Left - lCurrentPicture.Width - 15
-                                lCountNoFlag += 1
+                                lFlagCount += 1
                             End If
                         End If
                     End If
                 End If
             Next
-            ' lCountNoFlag counts pictures actually inserted, so the message appears only when
+            ' lFlagCount counts pictures actually inserted, so the message appears only when
             ' none was.
-            If lCountNoFlag = 0 Then
+            If lFlagCount = 0 Then
                 MsgBox(My.Resources.ResourceManager.GetString("NoFlagsInserted"))
             End If
         End If
@@ -373,7 +373,7 @@ Partial Public NotInheritable Class ThisAddIn
                     Exit Sub
                 End If
 
-                Dim lLastStep As Single
+                Dim lNextTop As Single
                 Dim lIndentLevelStep As Integer
                 Dim lIndentLevel As Integer
                 Dim lTextRange As Core.TextRange2
@@ -381,8 +381,8 @@ Partial Public NotInheritable Class ThisAddIn
 
                 ' Ten slots, indexed 0 to 9: slot 0 holds the mapped plain text and slots 1 to 9
                 ' hold the indent levels.
-                Dim lListOfIndentLevels(9) As Integer
-                For Each lIndentLevelStep In lListOfIndentLevels
+                Dim lParagraphCountOfEachIndent(9) As Integer
+                For Each lIndentLevelStep In lParagraphCountOfEachIndent
                     lIndentLevelStep = 0
                 Next
 
@@ -396,10 +396,10 @@ Partial Public NotInheritable Class ThisAddIn
                     Else
                         lIndentLevel = lTextRange.ParagraphFormat.IndentLevel
                     End If
-                    lListOfIndentLevels(lIndentLevel) += 1
+                    lParagraphCountOfEachIndent(lIndentLevel) += 1
                 Next
 
-                lDialogBreakTextBox = New BreakTextBox(lListOfIndentLevels)
+                lDialogBreakTextBox = New BreakTextBox(lParagraphCountOfEachIndent)
                 lDialogBreakTextBox.ShowDialog()
 
                 lIndentLevel = lDialogBreakTextBox.indentLevelSelected
@@ -409,7 +409,7 @@ Partial Public NotInheritable Class ThisAddIn
                     Dim lStart As Integer = 1
                     Dim lNext As Integer
                     Dim lIndentLevelEnd As Integer
-                    lLastStep = CInt(.Item(1).Top)
+                    lNextTop = CInt(.Item(1).Top)
 
                     Dim lSlide As PPT.Slide = CType(lDocWindow.View.Slide, PPT.Slide)
 
@@ -431,9 +431,9 @@ Partial Public NotInheritable Class ThisAddIn
 
                         ' Height 10 is only a starting value, since auto-size below fits it to the
                         ' pasted text. Left and width follow the source shape.
-                        Dim lShapeOfMy As PPT.Shape = lSlide.Shapes.AddShape(Core.MsoAutoShapeType.msoShapeRectangle, .Item(1).Left, CInt(lLastStep), .Item(1).Width, 10)
+                        Dim lNewShape As PPT.Shape = lSlide.Shapes.AddShape(Core.MsoAutoShapeType.msoShapeRectangle, .Item(1).Left, CInt(lNextTop), .Item(1).Width, 10)
                         Dim lSourceShape As PPT.Shape = .Item(1)
-                        With lShapeOfMy
+                        With lNewShape
                             .Fill.Visible = Core.MsoTriState.msoTrue
                             .Fill.ForeColor = lSourceShape.Fill.ForeColor
                             .Fill.Transparency = lSourceShape.Fill.Transparency
@@ -445,14 +445,14 @@ Partial Public NotInheritable Class ThisAddIn
                         ' formatting and the clipboard's previous content is replaced. The paragraph
                         ' mark before the next block is left out, so no box ends with an empty line.
                         .Item(1).TextFrame2.TextRange.Characters(lStart, lNext - lStart - If(lNext <= .Item(1).TextFrame2.TextRange.Characters.Count, 1, 0)).Copy()
-                        lShapeOfMy.TextFrame2.TextRange.Paste()
-                        lShapeOfMy.TextFrame2.VerticalAnchor = Core.MsoVerticalAnchor.msoAnchorTop
+                        lNewShape.TextFrame2.TextRange.Paste()
+                        lNewShape.TextFrame2.VerticalAnchor = Core.MsoVerticalAnchor.msoAnchorTop
 
-                        lShapeOfMy.TextFrame2.AutoSize = Core.MsoAutoSize.msoAutoSizeShapeToFitText
+                        lNewShape.TextFrame2.AutoSize = Core.MsoAutoSize.msoAutoSizeShapeToFitText
                         ' Each new shape sits 10 points below the previous one, using its height
                         ' after auto-size has fitted it to the text. For example, a source top of
                         ' 100 and a first piece 40 high puts the second piece at 150.
-                        lLastStep = CInt(lLastStep + lShapeOfMy.Height + 10)
+                        lNextTop = CInt(lNextTop + lNewShape.Height + 10)
                         lStart = lNext
                     End While
 
@@ -501,8 +501,8 @@ Partial Public NotInheritable Class ThisAddIn
                 End If
 
                 Dim lShapeIndex As Integer
-                Dim lCharacterCube As Core.TextRange2
-                Dim lShapeIndexCopy As Integer
+                Dim lSourceCharacter As Core.TextRange2
+                Dim lCharacterIndex As Integer
                 Dim lLastCount As Integer
                 Dim lCharacterCount As Integer
                 Dim lInsertChar As Char
@@ -529,10 +529,10 @@ Partial Public NotInheritable Class ThisAddIn
                 For lShapeIndex = 2 To .Count
                     If .Item(lShapeIndex).HasTextFrame Then
                         lLastCount = 1
-                        lShapeIndexCopy = 1
+                        lCharacterIndex = 1
                         ' Each merged shape's text starts on a new line of the first shape.
                         .Item(1).TextFrame2.TextRange.InsertAfter(vbCrLf)
-                        While lShapeIndexCopy <= .Item(lShapeIndex).TextFrame2.TextRange.Text.Count
+                        While lCharacterIndex <= .Item(lShapeIndex).TextFrame2.TextRange.Text.Count
                             If Not IsNothing(lProgress) Then
                                 ' Stopping leaves the text merged so far in the first shape and
                                 ' deletes none of the source shapes.
@@ -541,40 +541,40 @@ Partial Public NotInheritable Class ThisAddIn
                                     Exit Sub
                                 End If
                             End If
-                            lCharacterCube = .Item(lShapeIndex).TextFrame2.TextRange.Characters(lShapeIndexCopy, 1)
+                            lSourceCharacter = .Item(lShapeIndex).TextFrame2.TextRange.Characters(lCharacterIndex, 1)
                             ' Characters with a length of 1 yields a single character, whose text
                             ' is converted to one Char before being appended.
-                            lInsertChar = CType(lCharacterCube.Text, Char)
+                            lInsertChar = CType(lSourceCharacter.Text, Char)
                             .Item(1).TextFrame2.TextRange.InsertAfter(lInsertChar)
                             Dim lLastCharIndex As Integer = .Item(1).TextFrame2.TextRange.Characters(-1, -1).Count
                             ' The appended character is the last one of the first shape.
                             ' InsertAfter receives only a Char, so language, font and paragraph
                             ' settings are copied onto it afterwards.
                             Dim lCharacterCopy As Core.TextRange2 = .Item(1).TextFrame2.TextRange.Characters(lLastCharIndex, 1)
-                            lCharacterCopy.LanguageID = lCharacterCube.LanguageID
-                            lCharacterCopy.Font.Bold = lCharacterCube.Font.Bold
-                            lCharacterCopy.Font.UnderlineStyle = lCharacterCube.Font.UnderlineStyle
-                            lCharacterCopy.Font.Italic = lCharacterCube.Font.Italic
-                            lCharacterCopy.Font.Fill.ForeColor = lCharacterCube.Font.Fill.ForeColor
+                            lCharacterCopy.LanguageID = lSourceCharacter.LanguageID
+                            lCharacterCopy.Font.Bold = lSourceCharacter.Font.Bold
+                            lCharacterCopy.Font.UnderlineStyle = lSourceCharacter.Font.UnderlineStyle
+                            lCharacterCopy.Font.Italic = lSourceCharacter.Font.Italic
+                            lCharacterCopy.Font.Fill.ForeColor = lSourceCharacter.Font.Fill.ForeColor
 
                             With lCharacterCopy.ParagraphFormat
-                                .FirstLineIndent = lCharacterCube.ParagraphFormat.FirstLineIndent
-                                .IndentLevel = lCharacterCube.ParagraphFormat.IndentLevel
-                                .LeftIndent = lCharacterCube.ParagraphFormat.LeftIndent
-                                .Alignment = lCharacterCube.ParagraphFormat.Alignment
-                                .SpaceAfter = lCharacterCube.ParagraphFormat.SpaceAfter
-                                .SpaceBefore = lCharacterCube.ParagraphFormat.SpaceBefore
-                                .Bullet.Visible = lCharacterCube.ParagraphFormat.Bullet.Visible
+                                .FirstLineIndent = lSourceCharacter.ParagraphFormat.FirstLineIndent
+                                .IndentLevel = lSourceCharacter.ParagraphFormat.IndentLevel
+                                .LeftIndent = lSourceCharacter.ParagraphFormat.LeftIndent
+                                .Alignment = lSourceCharacter.ParagraphFormat.Alignment
+                                .SpaceAfter = lSourceCharacter.ParagraphFormat.SpaceAfter
+                                .SpaceBefore = lSourceCharacter.ParagraphFormat.SpaceBefore
+                                .Bullet.Visible = lSourceCharacter.ParagraphFormat.Bullet.Visible
                                 ' Bullet details are copied only when the bullet is visible.
                                 If .Bullet.Visible = Core.MsoTriState.msoTrue Then
-                                    .Bullet.RelativeSize = lCharacterCube.ParagraphFormat.Bullet.RelativeSize
-                                    .Bullet.Style = lCharacterCube.ParagraphFormat.Bullet.Style
-                                    .Bullet.UseTextColor = lCharacterCube.ParagraphFormat.Bullet.UseTextColor
-                                    .Bullet.Character = lCharacterCube.ParagraphFormat.Bullet.Character
+                                    .Bullet.RelativeSize = lSourceCharacter.ParagraphFormat.Bullet.RelativeSize
+                                    .Bullet.Style = lSourceCharacter.ParagraphFormat.Bullet.Style
+                                    .Bullet.UseTextColor = lSourceCharacter.ParagraphFormat.Bullet.UseTextColor
+                                    .Bullet.Character = lSourceCharacter.ParagraphFormat.Bullet.Character
                                 End If
                             End With
 
-                            lShapeIndexCopy += 1
+                            lCharacterIndex += 1
                             lCharacterCount += 1
 
                             If Not IsNothing(lProgress) Then

@@ -71,14 +71,11 @@ Partial Public NotInheritable Class ThisAddIn
             End If
 
             If theShape.HasTable = MsoTriState.msoTrue Then
-                Dim tbl As Table
                 Dim theRow As Integer
                 Dim theColumn As Integer
                 Dim theCell As Cell
 
-                tbl = theShape.Table
-
-                With tbl
+                With theShape.Table
                     For theRow = 1 To .Rows.Count
                         For theColumn = 1 To .Columns.Count
                             theCell = .Cell(theRow, theColumn)
@@ -161,14 +158,11 @@ Partial Public NotInheritable Class ThisAddIn
             End If
 
             If theShape.HasTable = MsoTriState.msoTrue Then
-                Dim tbl As Table
                 Dim theRow As Integer
                 Dim theColumn As Integer
                 Dim theCell As Cell
 
-                tbl = theShape.Table
-
-                With tbl
+                With theShape.Table
                     For theRow = 1 To .Rows.Count
                         For theColumn = 1 To .Columns.Count
                             theCell = .Cell(theRow, theColumn)
@@ -299,14 +293,11 @@ Partial Public NotInheritable Class ThisAddIn
                 End If
 
                 If pptShape.HasTable = MsoTriState.msoTrue Then
-                    Dim tbl As Table
                     Dim theRow As Integer
                     Dim theColumn As Integer
                     Dim theCell As Cell
 
-                    tbl = pptShape.Table
-
-                    With tbl
+                    With pptShape.Table
                         For theRow = 1 To .Rows.Count
                             For theColumn = 1 To .Columns.Count
                                 theCell = .Cell(theRow, theColumn)
@@ -375,13 +366,13 @@ Partial Public NotInheritable Class ThisAddIn
 
                 Dim defaultCellData As String = "..."
 
-                Dim singleHorSeparatorHeight As Integer
+                Dim cellSpacing As Integer
                 ' The separator thickness comes from the form in centimetres, is converted to
                 ' points, stored as whole points and held to 5..50. It serves as the gap between
                 ' neighbouring cells and on each side of separator lines, in both directions.
-                singleHorSeparatorHeight = Utilities.CentimetersToPoints(ShapesTableForm.DefaultSpacingSpin.Value)
-                If singleHorSeparatorHeight < 5 Then singleHorSeparatorHeight = 5
-                If singleHorSeparatorHeight > 50 Then singleHorSeparatorHeight = 50
+                cellSpacing = Utilities.CentimetersToPoints(ShapesTableForm.DefaultSpacingSpin.Value)
+                If cellSpacing < 5 Then cellSpacing = 5
+                If cellSpacing > 50 Then cellSpacing = 50
 
                 Dim cellHeight As Single
                 Dim cellWidth As Single
@@ -408,10 +399,10 @@ Partial Public NotInheritable Class ThisAddIn
                 ' each separator line. Example: 860 usable points, 4 columns, 3 separators and a
                 ' 10-point gap give (860 - 10*6) / 4 = 200. The width falls back to 25 when the
                 ' gaps use up the whole width.
-                cellWidth = ((slideWidth - offset_X) - singleHorSeparatorHeight * (colsNumber + vertSeparatorsCount - 1)) / colsNumber
+                cellWidth = ((slideWidth - offset_X) - cellSpacing * (colsNumber + vertSeparatorsCount - 1)) / colsNumber
                 If cellWidth <= 0 Then cellWidth = 25
 
-                cellHeight = ((slideHeight - offset_Y) - singleHorSeparatorHeight * (rowsNumber + horSeparatorsCount - 1)) / rowsNumber
+                cellHeight = ((slideHeight - offset_Y) - cellSpacing * (rowsNumber + horSeparatorsCount - 1)) / rowsNumber
                 If cellHeight <= 0 Then cellHeight = 25
                 ' Clearing the selection means only the shapes added below are grouped at the end.
                 theDoc.Selection.Unselect()
@@ -462,7 +453,7 @@ Partial Public NotInheritable Class ThisAddIn
 
                         ' This steps down by the cell and one gap. When horizontal separators are
                         ' on, a second gap is added below, leaving room on both sides of the line.
-                        currentY = currentY + singleHorSeparatorHeight + cellHeight
+                        currentY = currentY + cellSpacing + cellHeight
 
                         If horIdx = 0 Then
                             ' After the first column is built, this holds the top of its last row.
@@ -472,27 +463,27 @@ Partial Public NotInheritable Class ThisAddIn
 
                         If horSeparatorsCount > 0 Then
                             ' Horizontal lines are added only while building the last column. Each
-                            ' runs from currentZ to the right edge of that column, and none is
+                            ' runs from lineLeft to the right edge of that column, and none is
                             ' drawn after the last row.
                             If horIdx = (colsNumber - 1) Then
-                                Dim currentZ As Single
-                                currentZ = leftOffset
+                                Dim lineLeft As Single
+                                lineLeft = leftOffset
                                 ' When separators must not cross the row-header column, lines
                                 ' start after that column and its gap. One more gap is added when
                                 ' vertical separators are on.
                                 If ShapesTableForm.HorSepsThroughRowHeaderCB.Checked = False And ShapesTableForm.RowHeadersCB.Checked Then
-                                    currentZ = currentZ + cellWidth + singleHorSeparatorHeight
+                                    lineLeft = lineLeft + cellWidth + cellSpacing
 
                                     'correct line left margin based on row header column separators
                                     If vertSeparatorsCount <> 0 Then
-                                        currentZ = currentZ + singleHorSeparatorHeight
+                                        lineLeft = lineLeft + cellSpacing
                                     End If
 
                                 End If
 
 
                                 If verIdx < (rowsNumber - 1) Then
-                                    theLine = theSlide.Shapes.AddLine(currentZ, currentY, currentX + cellWidth, currentY)
+                                    theLine = theSlide.Shapes.AddLine(lineLeft, currentY, currentX + cellWidth, currentY)
                                     theLine.Select(MsoTriState.msoFalse)
                                     mVisualStyle.ShapeTableStyle.StyleSeparator(theLine)
 
@@ -507,35 +498,35 @@ Partial Public NotInheritable Class ThisAddIn
                                 End If
                             End If
 
-                            currentY = currentY + singleHorSeparatorHeight
+                            currentY = currentY + cellSpacing
                         End If
 
                         verIdx = verIdx + 1
                     End While
 
-                    currentX = currentX + singleHorSeparatorHeight + cellWidth
-                    Dim vertSepAllowed As Boolean = Not ShapesTableForm.VertSepsThroughColHeaderCB.Checked
+                    currentX = currentX + cellSpacing + cellWidth
+                    Dim vertSepBelowColHeader As Boolean = Not ShapesTableForm.VertSepsThroughColHeaderCB.Checked
                     If vertSeparatorsCount > 0 Then
 
                         ' No vertical line is drawn after the last column or after the row-header
                         ' column; in those cases currentX does not get the extra gap.
                         If horIdx < colsNumber - 1 Then
                             If Not (horIdx = 0 And ShapesTableForm.RowHeadersCB.Checked = True) Then
-                                Dim zTop As Single = topOffset
+                                Dim lineTop As Single = topOffset
                                 ' This is the bottom of the last row. Example: 3 rows, 2
                                 ' horizontal separators, a cellHeight of 100 and a gap of 10 give
                                 ' 100 + 300 + 4*10 = 440.
-                                Dim zBott As Single = zTop + rowsNumber * cellHeight + (rowsNumber + horSeparatorsCount - 1) * singleHorSeparatorHeight
+                                Dim lineBottom As Single = lineTop + rowsNumber * cellHeight + (rowsNumber + horSeparatorsCount - 1) * cellSpacing
 
-                                ' vertSepAllowed is true when the through-header box is unchecked.
+                                ' vertSepBelowColHeader is true when the through-header box is unchecked.
                                 ' The line then starts below the header row and its gap, plus the
                                 ' gap below the header line when horizontal separators are on.
-                                If vertSepAllowed = True Then
+                                If vertSepBelowColHeader = True Then
                                     If ShapesTableForm.ColumnHeadersCB.Checked = True Then
-                                        zTop = zTop + cellHeight
-                                        zTop = zTop + singleHorSeparatorHeight
+                                        lineTop = lineTop + cellHeight
+                                        lineTop = lineTop + cellSpacing
                                         If horSeparatorsCount > 0 Then
-                                            zTop = zTop + singleHorSeparatorHeight
+                                            lineTop = lineTop + cellSpacing
                                         End If
                                     End If
                                 End If
@@ -543,14 +534,14 @@ Partial Public NotInheritable Class ThisAddIn
                                 ' With a single row that is a column header, the line spans only
                                 ' that row.
                                 If rowsNumber = 1 And ShapesTableForm.ColumnHeadersCB.Checked = True Then
-                                    zTop = currentY_1st
-                                    zBott = topOffset + cellHeight
+                                    lineTop = currentY_1st
+                                    lineBottom = topOffset + cellHeight
                                 End If
 
-                                theLine = theSlide.Shapes.AddLine(currentX, zTop, currentX, zBott)
+                                theLine = theSlide.Shapes.AddLine(currentX, lineTop, currentX, lineBottom)
                                 theLine.Select(MsoTriState.msoFalse)
                                 mVisualStyle.ShapeTableStyle.StyleSeparator(theLine)
-                                currentX = currentX + singleHorSeparatorHeight
+                                currentX = currentX + cellSpacing
                             End If
                         End If
 
@@ -600,7 +591,7 @@ Partial Public NotInheritable Class ThisAddIn
 
             ' This gap is placed on each side of every separator and between neighbouring cells;
             ' it is twice the style's external margin.
-            Dim cellTextMarginX As Integer = CInt(mVisualStyle.ShapeTableStyle.cellExternalMargin * 2)
+            Dim cellSpacing As Integer = CInt(mVisualStyle.ShapeTableStyle.cellExternalMargin * 2)
 
             Dim cellHeight As Integer
             Dim cellWidth As Integer
@@ -643,14 +634,14 @@ Partial Public NotInheritable Class ThisAddIn
             Dim totalColsCount As Integer
             totalColsCount = colsNumber + vertSepsCount
 
-            Dim maxSizeChange As Integer = mVisualStyle.ShapeTableStyle.separatorLineWeight
+            Dim separatorWeight As Integer = mVisualStyle.ShapeTableStyle.separatorLineWeight
 
             Dim cellOuterWidth As Integer
             ' The width left after separators and the gaps around every slot is shared by the
             ' columns. CInt rounds to the nearest whole number, ties to even. Example: 860 usable
             ' points, 4 columns, 3 separators of weight 1 and a gap of 6 give (860 - 3 - 6*6) / 4
             ' = 205.25, so 205.
-            cellWidth = CInt((slideWidth - maxSizeChange * vertSepsCount - (totalColsCount - 1) * cellTextMarginX) / colsNumber)
+            cellWidth = CInt((slideWidth - separatorWeight * vertSepsCount - (totalColsCount - 1) * cellSpacing) / colsNumber)
             ' With a cell border, positions step by the width plus the border line on both sides.
             ' The rectangle itself is still created cellWidth wide.
             If mVisualStyle.ShapeTableStyle.cellBorder = MsoTriState.msoTrue Then
@@ -661,45 +652,45 @@ Partial Public NotInheritable Class ThisAddIn
 
             'Rows
             Dim cellOuterHeight As Integer
-            cellHeight = CInt((slideHeight - maxSizeChange * horSepsCount - (totalRowsCount - 1) * cellTextMarginX) / rowsNumber)
+            cellHeight = CInt((slideHeight - separatorWeight * horSepsCount - (totalRowsCount - 1) * cellSpacing) / rowsNumber)
             If mVisualStyle.ShapeTableStyle.cellBorder = MsoTriState.msoTrue Then
                 cellOuterHeight = cellHeight + 2 * mVisualStyle.TextBoxStyle.LineWeight
             Else
                 cellOuterHeight = cellHeight
             End If
 
-            Dim verticalResize As Integer
-            Dim colHeaderTopMargin As Integer
+            Dim firstBodyRowNumber As Integer
+            Dim vertSepTop As Integer
             If ShapesTableForm.ColumnHeadersCB.Checked Then
-                verticalResize = 2
+                firstBodyRowNumber = 2
             Else
-                verticalResize = 1
+                firstBodyRowNumber = 1
             End If
             ' With column headers on, vertical separators start below the header row and its
             ' separator: topOffset + outer height + gap + separator weight + gap. Without column
-            ' headers verticalResize is 1, so this stays at topOffset.
-            colHeaderTopMargin = topOffset + (cellOuterHeight + cellTextMarginX + maxSizeChange + cellTextMarginX) * (verticalResize - 1)
+            ' headers firstBodyRowNumber is 1, so this stays at topOffset.
+            vertSepTop = topOffset + (cellOuterHeight + cellSpacing + separatorWeight + cellSpacing) * (firstBodyRowNumber - 1)
 
             ' Clearing the selection means only the shapes added here are selected, and grouped,
             ' at the end.
             theDoc.Selection.Unselect()
 
-            Dim currentX, currentY As Integer
-            Dim lncounter, cellCounter, rectCounter, rowCount As Integer
+            Dim rectRowsPlaced, separatorSlotsPlaced As Integer
+            Dim lncounter, cellCounter, rectCounter, vertSepsPlaced As Integer
             Dim theRect As Shape = Nothing
 
             lncounter = 1
-            currentX = 0
-            currentY = 0
+            rectRowsPlaced = 0
+            separatorSlotsPlaced = 0
 
             ' Each pass fills one line slot out of totalRowsCount. A slot is a row of rectangles,
-            ' a full-width horizontal separator, or the column-header separator. currentX counts
-            ' the rectangle rows placed and currentY counts the separator slots placed. Every top
+            ' a full-width horizontal separator, or the column-header separator. rectRowsPlaced counts
+            ' the rectangle rows placed and separatorSlotsPlaced counts the separator slots placed. Every top
             ' below is derived from both counts, so each branch must advance exactly one of them.
             While (lncounter < totalRowsCount + 1)
                 cellCounter = 1
                 rectCounter = 0
-                rowCount = 0
+                vertSepsPlaced = 0
 
                 ' With column headers on, slot 2 is always the header separator. That is why
                 ' horSepsCount is 1 when only column headers are on: 3 rows give the slots header,
@@ -709,24 +700,24 @@ Partial Public NotInheritable Class ThisAddIn
 
                         Dim cl_left As Integer
                         If ShapesTableForm.VerticalSeparatorsCB.Checked Then
-                            cl_left = leftOffset + rectCounter * (cellOuterWidth + cellTextMarginX + maxSizeChange + cellTextMarginX)
+                            cl_left = leftOffset + rectCounter * (cellOuterWidth + cellSpacing + separatorWeight + cellSpacing)
                         Else
-                            cl_left = leftOffset + rectCounter * (cellOuterWidth + cellTextMarginX)
+                            cl_left = leftOffset + rectCounter * (cellOuterWidth + cellSpacing)
                         End If
 
-                        Dim cl_top As Integer = topOffset + currentX * (cellOuterHeight + cellTextMarginX) + currentY * (maxSizeChange + cellTextMarginX)
-                        ' cl_left2 is computed exactly like cl_top, so the connector is horizontal
+                        Dim cl_top As Integer = topOffset + rectRowsPlaced * (cellOuterHeight + cellSpacing) + separatorSlotsPlaced * (separatorWeight + cellSpacing)
+                        ' cl_top2 is computed exactly like cl_top, so the connector is horizontal
                         ' and runs cellWidth to the right under each header cell.
-                        Dim cl_left2 As Integer = topOffset + currentX * (cellOuterHeight + cellTextMarginX) + currentY * (maxSizeChange + cellTextMarginX)
+                        Dim cl_top2 As Integer = topOffset + rectRowsPlaced * (cellOuterHeight + cellSpacing) + separatorSlotsPlaced * (separatorWeight + cellSpacing)
 
-                        Dim addSH As Boolean = True
+                        Dim addHeaderSeparator As Boolean = True
                         ' No header separator is drawn under the row-header column.
                         If ShapesTableForm.RowHeadersCB.Checked And cellCounter = 1 Then
-                            addSH = False
+                            addHeaderSeparator = False
                         End If
 
-                        If addSH Then
-                            theRect = theSlide.Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, cl_left, cl_top, cl_left + cellWidth, cl_left2)
+                        If addHeaderSeparator Then
+                            theRect = theSlide.Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, cl_left, cl_top, cl_left + cellWidth, cl_top2)
                             theRect.Select(MsoTriState.msoFalse)
                             mVisualStyle.ShapeTableStyle.StyleColHeaderSeparator(theRect)
                         End If
@@ -736,7 +727,7 @@ Partial Public NotInheritable Class ThisAddIn
 
                     End While
 
-                    currentY = currentY + 1
+                    separatorSlotsPlaced = separatorSlotsPlaced + 1
                 Else
                     ' With column headers and horizontal separators both on, slot 2 goes to the
                     ' header branch and every later even slot lands here. For example, 3 rows give
@@ -744,34 +735,34 @@ Partial Public NotInheritable Class ThisAddIn
                     If ShapesTableForm.HorizontalSeparatorsCB.Checked And lncounter Mod 2 = 0 Then
 
                         'a horizontal separator line
-                        theRect = theSlide.Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, leftOffset, topOffset + currentX * (cellOuterHeight + cellTextMarginX) + currentY * (maxSizeChange + cellTextMarginX), leftOffset + slideWidth, topOffset + currentX * (cellOuterHeight + cellTextMarginX) + currentY * (maxSizeChange + cellTextMarginX))
+                        theRect = theSlide.Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, leftOffset, topOffset + rectRowsPlaced * (cellOuterHeight + cellSpacing) + separatorSlotsPlaced * (separatorWeight + cellSpacing), leftOffset + slideWidth, topOffset + rectRowsPlaced * (cellOuterHeight + cellSpacing) + separatorSlotsPlaced * (separatorWeight + cellSpacing))
                         theRect.Select(MsoTriState.msoFalse)
                         mVisualStyle.ShapeTableStyle.StyleSeparator(theRect)
-                        currentY = currentY + 1
+                        separatorSlotsPlaced = separatorSlotsPlaced + 1
                     Else
 
                         'a row of rectangle shapes
                         While cellCounter < totalColsCount + 1
                             Dim cl_top, cl_left As Integer
-                            cl_left = leftOffset + rectCounter * cellOuterWidth + rowCount * maxSizeChange + (rectCounter + rowCount) * cellTextMarginX
+                            cl_left = leftOffset + rectCounter * cellOuterWidth + vertSepsPlaced * separatorWeight + (rectCounter + vertSepsPlaced) * cellSpacing
 
-                            cl_top = topOffset + currentX * (cellOuterHeight + cellTextMarginX) + currentY * (maxSizeChange + cellTextMarginX)
+                            cl_top = topOffset + rectRowsPlaced * (cellOuterHeight + cellSpacing) + separatorSlotsPlaced * (separatorWeight + cellSpacing)
 
                             ' Vertical separators are drawn only while building the first row
                             ' under the header: row 0 without column headers, row 1 with them.
-                            ' Each one spans from colHeaderTopMargin to the bottom of the usable
+                            ' Each one spans from vertSepTop to the bottom of the usable
                             ' area, so it is added once. In the other rows the separator slot only
-                            ' advances rowCount to keep the spacing.
-                            Dim addVertSeparator As Boolean = ShapesTableForm.VerticalSeparatorsCB.Checked And currentX = verticalResize - 1
+                            ' advances vertSepsPlaced to keep the spacing.
+                            Dim addVertSeparator As Boolean = ShapesTableForm.VerticalSeparatorsCB.Checked And rectRowsPlaced = firstBodyRowNumber - 1
 
                             If ((cellCounter Mod 2) = 0) And ShapesTableForm.VerticalSeparatorsCB.Checked Then
                                 If addVertSeparator Then
-                                    theRect = theSlide.Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, cl_left, colHeaderTopMargin, cl_left, topOffset + slideHeight)
+                                    theRect = theSlide.Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, cl_left, vertSepTop, cl_left, topOffset + slideHeight)
                                     theRect.Select(MsoTriState.msoFalse)
                                     mVisualStyle.ShapeTableStyle.StyleSeparator(theRect)
-                                    rowCount = rowCount + 1
+                                    vertSepsPlaced = vertSepsPlaced + 1
                                 Else
-                                    rowCount = rowCount + 1
+                                    vertSepsPlaced = vertSepsPlaced + 1
                                 End If
                             Else
                                 theRect = theSlide.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, cl_left, cl_top, cellWidth, cellHeight)
@@ -804,7 +795,7 @@ Partial Public NotInheritable Class ThisAddIn
                             cellCounter = cellCounter + 1
                         End While
 
-                        currentX = currentX + 1
+                        rectRowsPlaced = rectRowsPlaced + 1
                     End If
                 End If
 

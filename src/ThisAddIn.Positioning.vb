@@ -211,21 +211,21 @@ Partial Public NotInheritable Class ThisAddIn
                     Dim maxShapeHeight As Integer = 0
                     ' The grid origin is the first shape's position as it was before any shape
                     ' moves.
-                    Dim xStart As Integer = CInt(dw.Selection.ShapeRange.Item(1).Left)
-                    Dim yStart As Integer = CInt(dw.Selection.ShapeRange.Item(1).Top)
+                    Dim nextLeft As Integer = CInt(dw.Selection.ShapeRange.Item(1).Left)
+                    Dim rowTop As Integer = CInt(dw.Selection.ShapeRange.Item(1).Top)
                     ' The starting left edge is kept so each new row begins at the same x.
-                    Dim x As Integer = xStart
+                    Dim gridLeft As Integer = nextLeft
                     Dim shpCpt As Integer = 1
 
                     For Each currentShape As Shape In dw.Selection.ShapeRange
-                        currentShape.Left = xStart
-                        currentShape.Top = yStart
+                        currentShape.Left = nextLeft
+                        currentShape.Top = rowTop
                         ' The next column starts after this shape's own width plus the column
                         ' spacing. Columns therefore follow each shape's width rather than a fixed
-                        ' cell width. Example: widths 50 and spacing 10 put three columns at x,
-                        ' x+60 and x+120.
-                        xStart = CInt(xStart + currentShape.Width)
-                        xStart = xStart + columnsPadding
+                        ' cell width. Example: widths 50 and spacing 10 put three columns at gridLeft,
+                        ' gridLeft+60 and gridLeft+120.
+                        nextLeft = CInt(nextLeft + currentShape.Width)
+                        nextLeft = nextLeft + columnsPadding
                         ' A row's height is its tallest shape, so shapes in a row never overlap
                         ' the next row.
                         If currentShape.Height > maxShapeHeight Then
@@ -239,10 +239,10 @@ Partial Public NotInheritable Class ThisAddIn
                         If intColNo > columnsCount Then
                             intColNo = 1
                             intRowNo += 1
-                            yStart = yStart + maxShapeHeight
-                            yStart = yStart + rowsPadding
+                            rowTop = rowTop + maxShapeHeight
+                            rowTop = rowTop + rowsPadding
                             maxShapeHeight = 0
-                            xStart = x
+                            nextLeft = gridLeft
                         End If
 
                         If Not IsNothing(progressDlg) Then

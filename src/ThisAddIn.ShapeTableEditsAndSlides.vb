@@ -28,11 +28,10 @@ Partial Public NotInheritable Class ThisAddIn
                     If tRowCount > 0 Then
                         Dim tInputForm As New InsertInShapeTableForm(InsertInShapeTableForm.FormType.Rows, tRowCount)
                         tInputForm.ShowDialog()
-                        Dim tResult = tInputForm.Status
-                        ' Status 0 means the dialog was confirmed. Any other status leaves the
+                        ' Status Ok means the dialog was confirmed. Any other status leaves the
                         ' table untouched. The chosen position is lowered by one before the call,
                         ' and KeepSize is passed negated.
-                        If tResult = 0 Then tShapeTable.InsertRow(tInputForm.Value - 1, Not tInputForm.KeepSize, tInputForm.CopySeparatorsCB.Checked)
+                        If tInputForm.Status = InsertInShapeTableForm.FormStatus.Ok Then tShapeTable.InsertRow(tInputForm.Value - 1, Not tInputForm.KeepSize, tInputForm.CopySeparatorsCB.Checked)
                         tInputForm.Dispose()
                         tInputForm = Nothing
                     End If
@@ -58,8 +57,7 @@ Partial Public NotInheritable Class ThisAddIn
                     If tColCount > 0 Then
                         Dim tInputForm As New InsertInShapeTableForm(InsertInShapeTableForm.FormType.Columns, tColCount)
                         tInputForm.ShowDialog()
-                        Dim tResult = tInputForm.Status
-                        If tResult = 0 Then tShapeTable.InsertColumn(tInputForm.Value - 1, Not tInputForm.KeepSize, tInputForm.CopySeparatorsCB.Checked)
+                        If tInputForm.Status = InsertInShapeTableForm.FormStatus.Ok Then tShapeTable.InsertColumn(tInputForm.Value - 1, Not tInputForm.KeepSize, tInputForm.CopySeparatorsCB.Checked)
                         tInputForm.Dispose()
                         tInputForm = Nothing
                     End If
@@ -234,7 +232,7 @@ Partial Public NotInheritable Class ThisAddIn
                 topShapeForDeletion = tDocWnd.Selection.ShapeRange.Item(1).Top
                 ' Only a single selected shape can be earmarked, because its position and types
                 ' become the pattern for DeleteOnSlides.
-                shapeTypeForDeletion = CType(tDocWnd.Selection.ShapeRange.Item(1).Type, Microsoft.Office.Core.MsoShapeType)
+                shapeTypeForDeletion = tDocWnd.Selection.ShapeRange.Item(1).Type
                 autoshapeTypeForDeletion = tDocWnd.Selection.ShapeRange.Item(1).AutoShapeType
                 backgroundFillShapeForDeletion = tDocWnd.Selection.ShapeRange.Item(1).Fill.BackColor
                 mRibbon.Invalidate("DeleteOnSlidesButtonLarge")
@@ -274,7 +272,7 @@ Partial Public NotInheritable Class ThisAddIn
             MsgBox(My.Resources.SelectSlidesToSearchForDeletion)
             Exit Sub
         End If
-        Dim totalPasted As Integer = 0
+        Dim totalDeleted As Integer = 0
 
         For Each slide As PowerPoint.Slide In tSlideRange
             ' Indices run downwards so that deleting a shape does not shift the ones still to be
@@ -288,13 +286,13 @@ Partial Public NotInheritable Class ThisAddIn
                 ' fill colour takes no part in the match.
                 If slideShape.Type = shapeTypeForDeletion AndAlso slideShape.AutoShapeType = autoshapeTypeForDeletion AndAlso Math.Sqrt((slideShape.Top - topShapeForDeletion) ^ 2 + (slideShape.Left - leftShapeForDeletion) ^ 2) <= 15 Then
                     slideShape.Delete()
-                    totalPasted += 1
+                    totalDeleted += 1
                     Exit For
                 End If
             Next
         Next
-        If totalPasted > 0 Then
-            MsgBox(String.Format(My.Resources.xShapesDeleted, totalPasted))
+        If totalDeleted > 0 Then
+            MsgBox(String.Format(My.Resources.xShapesDeleted, totalDeleted))
             ' The earmark is cleared only after something was deleted. When nothing matched, it
             ' stays set so other slides can be tried.
             ResetEarmarkedVariables()
@@ -340,7 +338,7 @@ Partial Public NotInheritable Class ThisAddIn
                 End If
 
                 If adjustZorder = True Then
-                    Dim totalSelectedChevrons As Object = ArrayLenght(selectedChevrons)
+                    Dim totalSelectedChevrons As Object = ArrayLength(selectedChevrons)
                     Dim orderedChevrons(CInt(totalSelectedChevrons - 1)) As PowerPoint.Shape
 
                     For Each currentChevron As PowerPoint.Shape In selectedChevrons

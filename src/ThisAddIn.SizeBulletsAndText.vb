@@ -145,19 +145,19 @@ Partial Public NotInheritable Class ThisAddIn
         ' Alignment, line rules and bullet look are applied to every paragraph first. Indents and
         ' characters are applied only for IndentLevel 1 to 5, so other levels keep their indents.
         For i As Integer = 1 To frame.TextRange.Paragraphs.Count
-            Dim fmt_1st_lvl As Office.ParagraphFormat2 = shp.TextFrame2.TextRange.Item(i).ParagraphFormat
-            fmt_1st_lvl.LineRuleAfter = Office.MsoTriState.msoFalse     'no line spacing for now
-            fmt_1st_lvl.LineRuleBefore = Office.MsoTriState.msoFalse    'same
-            fmt_1st_lvl.Alignment = Office.MsoParagraphAlignment.msoAlignLeft
+            Dim paragraphFormat As Office.ParagraphFormat2 = shp.TextFrame2.TextRange.Item(i).ParagraphFormat
+            paragraphFormat.LineRuleAfter = Office.MsoTriState.msoFalse     'no line spacing for now
+            paragraphFormat.LineRuleBefore = Office.MsoTriState.msoFalse    'same
+            paragraphFormat.Alignment = Office.MsoParagraphAlignment.msoAlignLeft
             ' Bullet properties are touched only when a bullet already exists, so this never adds
             ' bullets to plain paragraphs.
-            If fmt_1st_lvl.Bullet.Type <> Office.MsoBulletType.msoBulletNone Then
-                fmt_1st_lvl.Bullet.Visible = Office.MsoTriState.msoTrue
-                fmt_1st_lvl.Bullet.UseTextColor = params.BulletsUseTextColor
-                fmt_1st_lvl.Bullet.RelativeSize = params.DefaultBulletRelativeSize
-                fmt_1st_lvl.Bullet.UseTextFont = Office.MsoTriState.msoTrue
+            If paragraphFormat.Bullet.Type <> Office.MsoBulletType.msoBulletNone Then
+                paragraphFormat.Bullet.Visible = Office.MsoTriState.msoTrue
+                paragraphFormat.Bullet.UseTextColor = params.BulletsUseTextColor
+                paragraphFormat.Bullet.RelativeSize = params.DefaultBulletRelativeSize
+                paragraphFormat.Bullet.UseTextFont = Office.MsoTriState.msoTrue
             End If
-            fmt_1st_lvl = Nothing
+            paragraphFormat = Nothing
 
             If frame.TextRange.Paragraphs(i).IndentLevel = 1 Then
                 Dim fmt As Office.ParagraphFormat2 = shp.TextFrame2.TextRange.Item(i).ParagraphFormat
@@ -247,25 +247,25 @@ Partial Public NotInheritable Class ThisAddIn
 
         'à ce stade, procéder à l'espacement "brutal"
         frame = shp.TextFrame
-        Dim paragrphIndexAll As Integer = 1
-        Dim minIndentLevel As Integer = 1
-        Dim maxIndentLevel As Integer = 5
-        While paragrphIndexAll < frame.TextRange.Paragraphs.Count + 1
+        Dim paragraphIndex As Integer = 1
+        Dim deepestIndentLevel As Integer = 1
+        Dim shallowestIndentLevel As Integer = 5
+        While paragraphIndex < frame.TextRange.Paragraphs.Count + 1
             Dim fmt As PPt.ParagraphFormat
-            fmt = frame.TextRange.Paragraphs(paragrphIndexAll).ParagraphFormat
+            fmt = frame.TextRange.Paragraphs(paragraphIndex).ParagraphFormat
             fmt.SpaceBefore = params.DefaultParagraphSpacing
             fmt.SpaceAfter = 0
             fmt.LineRuleAfter = Office.MsoTriState.msoFalse     'no line spacing for now
             fmt.LineRuleBefore = Office.MsoTriState.msoFalse    'same
 
-            If shp.TextFrame.TextRange.Paragraphs(paragrphIndexAll).IndentLevel > minIndentLevel Then
-                minIndentLevel = shp.TextFrame.TextRange.Paragraphs(paragrphIndexAll).IndentLevel
+            If shp.TextFrame.TextRange.Paragraphs(paragraphIndex).IndentLevel > deepestIndentLevel Then
+                deepestIndentLevel = shp.TextFrame.TextRange.Paragraphs(paragraphIndex).IndentLevel
             End If
-            If shp.TextFrame.TextRange.Paragraphs(paragrphIndexAll).IndentLevel < maxIndentLevel Then
-                maxIndentLevel = shp.TextFrame.TextRange.Paragraphs(paragrphIndexAll).IndentLevel
+            If shp.TextFrame.TextRange.Paragraphs(paragraphIndex).IndentLevel < shallowestIndentLevel Then
+                shallowestIndentLevel = shp.TextFrame.TextRange.Paragraphs(paragraphIndex).IndentLevel
             End If
-            shp.TextFrame2.TextRange.Item(paragrphIndexAll).ParagraphFormat.SpaceBefore = params.DefaultParagraphSpacing
-            paragrphIndexAll += 1
+            shp.TextFrame2.TextRange.Item(paragraphIndex).ParagraphFormat.SpaceBefore = params.DefaultParagraphSpacing
+            paragraphIndex += 1
         End While
 
         'Si intelligent spacing est vrai, alors on supprime les espacements aux niveaux intermédiaires
@@ -277,22 +277,22 @@ Partial Public NotInheritable Class ThisAddIn
                 ' shallowest levels found above. For levels 1 to 3 the threshold is (3 - 1 + 1) /
                 ' 2.0 = 1.5, so levels 2 to 5 are marked. For a single level 2 it is 0.5, so every
                 ' level is marked. Floating division keeps the half.
-                noIntermediateSpace(i) = (i > (minIndentLevel - maxIndentLevel + 1) / 2.0)
+                noIntermediateSpace(i) = (i > (deepestIndentLevel - shallowestIndentLevel + 1) / 2.0)
             Next
-            paragrphIndexAll = 1
-            While paragrphIndexAll < frame.TextRange.Paragraphs.Count + 1
-                Dim aRange As PPt.TextRange = frame.TextRange.Paragraphs(paragrphIndexAll)
+            paragraphIndex = 1
+            While paragraphIndex < frame.TextRange.Paragraphs.Count + 1
+                Dim aRange As PPt.TextRange = frame.TextRange.Paragraphs(paragraphIndex)
                 ' And, not AndAlso, so both operands are evaluated. The first paragraph never
                 ' loses its space because there is no previous paragraph to compare.
-                If noIntermediateSpace(aRange.IndentLevel) = True And paragrphIndexAll > 1 Then
+                If noIntermediateSpace(aRange.IndentLevel) = True And paragraphIndex > 1 Then
                     'this means it is the second paragraph at a given level
-                    If shp.TextFrame.TextRange.Paragraphs(paragrphIndexAll - 1).IndentLevel = aRange.IndentLevel Then
+                    If shp.TextFrame.TextRange.Paragraphs(paragraphIndex - 1).IndentLevel = aRange.IndentLevel Then
                         'this means there was a previous paragraph at the same level
                         aRange.ParagraphFormat.SpaceBefore = 0
                     End If
                 End If
                 aRange = Nothing
-                paragrphIndexAll += 1
+                paragraphIndex += 1
             End While
             'finally, setting last paragraph spacing to 0
             If shp.TextFrame.TextRange.Paragraphs.Count > 0 Then

@@ -206,11 +206,11 @@ Partial Public NotInheritable Class ThisAddIn
                                                 ' The picture shape is wider than expected, its width possibly needs to be cropped
 
                                                 Dim RatioShape1ToThisShape As Double = .ShapeRange(1).Height / .ShapeRange(i).Height
-                                                Dim ThisShapeAteWidth As Double = .ShapeRange(i).Width * RatioShape1ToThisShape
+                                                Dim scaledPictureWidth As Double = .ShapeRange(i).Width * RatioShape1ToThisShape
 
                                                 .ShapeRange(i).Height = .ShapeRange(i).Height * RatioShape1ToThisShape
                                                 .ShapeRange(i).Width = .ShapeRange(1).Width
-                                                .ShapeRange(i).PictureFormat.Crop.PictureWidth = ThisShapeAteWidth
+                                                .ShapeRange(i).PictureFormat.Crop.PictureWidth = scaledPictureWidth
                                             Else
                                                 ' Example with a 200x100 reference and a 100x100
                                                 ' picture. The scale is 2, so the frame becomes
@@ -221,11 +221,11 @@ Partial Public NotInheritable Class ThisAddIn
                                                 End If
                                                 ' The picture shape is narrower than expected, its height possibly needs to be cropped
                                                 Dim RatioShape1ToThisShape As Double = .ShapeRange(1).Width / .ShapeRange(i).Width
-                                                Dim ThisShapeAteHeight As Double = .ShapeRange(i).Height * RatioShape1ToThisShape
+                                                Dim scaledPictureHeight As Double = .ShapeRange(i).Height * RatioShape1ToThisShape
 
                                                 .ShapeRange(i).Width = .ShapeRange(i).Width * RatioShape1ToThisShape
                                                 .ShapeRange(i).Height = .ShapeRange(1).Height
-                                                .ShapeRange(i).PictureFormat.Crop.PictureHeight = ThisShapeAteHeight
+                                                .ShapeRange(i).PictureFormat.Crop.PictureHeight = scaledPictureHeight
 
                                             End If
                                             ' The picture takes the reference's shape outline.

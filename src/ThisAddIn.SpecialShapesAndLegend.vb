@@ -129,19 +129,19 @@ Partial Public NotInheritable Class ThisAddIn
         Dim sign_top As Integer = 2
         Dim sign_left As Integer = 2
 
-        Dim autoShape0 As MsoAutoShapeType
+        Dim signShapeType As MsoAutoShapeType
         If sign = "plus" Then
-            autoShape0 = MsoAutoShapeType.msoShapeMathPlus
+            signShapeType = MsoAutoShapeType.msoShapeMathPlus
         ElseIf sign = "minus" Then
-            autoShape0 = MsoAutoShapeType.msoShapeMathMinus
+            signShapeType = MsoAutoShapeType.msoShapeMathMinus
         ElseIf sign = "divide" Then
-            autoShape0 = MsoAutoShapeType.msoShapeMathDivide
+            signShapeType = MsoAutoShapeType.msoShapeMathDivide
         ElseIf sign = "multiply" Then
-            autoShape0 = MsoAutoShapeType.msoShapeMathMultiply
+            signShapeType = MsoAutoShapeType.msoShapeMathMultiply
         ElseIf sign = "equal" Then
-            autoShape0 = MsoAutoShapeType.msoShapeMathEqual
+            signShapeType = MsoAutoShapeType.msoShapeMathEqual
         Else
-            autoShape0 = MsoAutoShapeType.msoShapeMathPlus
+            signShapeType = MsoAutoShapeType.msoShapeMathPlus
         End If
 
         ' Both parts are drawn at the slide's top-left corner and only the finished group is
@@ -159,7 +159,7 @@ Partial Public NotInheritable Class ThisAddIn
             .Tags.Add("SPECIAL_SHAPE_TYPE", "ST_MATHS_SIGN_BUBBLE")
         End With
 
-        Dim sign_shp As Shape = currentSlide.Shapes.AddShape(autoShape0, sign_left, sign_top, sign_width, sign_height)
+        Dim sign_shp As Shape = currentSlide.Shapes.AddShape(signShapeType, sign_left, sign_top, sign_width, sign_height)
         With sign_shp
             .Fill.Visible = MsoTriState.msoTrue
             .Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorBackground1
@@ -254,7 +254,7 @@ Partial Public NotInheritable Class ThisAddIn
         Dim end_value As Integer = 180
         Dim init_moon_value As Integer = -90
         Dim increment As Integer = (end_value - start_value) / step_size
-        Dim moonImplied As Integer
+        Dim moonValue As Integer
         If editingDocWindow.Selection.Type = PowerPoint.PpSelectionType.ppSelectionShapes Then
             If editingDocWindow.Selection.ShapeRange.Count >= 1 Then
                 For i As Integer = 1 To editingDocWindow.Selection.ShapeRange.Count
@@ -268,16 +268,16 @@ Partial Public NotInheritable Class ThisAddIn
                         oMoon.Adjustments(1) = init_moon_value
                         ' The stored value is rounded to a whole number here, so a value such as
                         ' 44.6 is treated as 45.
-                        moonImplied = oMoon.Adjustments(2)
+                        moonValue = oMoon.Adjustments(2)
                         ' This test must stay first. -90 is also a multiple of 45, so the next
                         ' branch would only raise the value of a hidden moon without showing it. A
                         ' hidden moon at -90 is shown at -45, each later call adds 45, and a
                         ' visible moon reading -90 is hidden.
-                        If moonImplied = init_moon_value And oMoon.Visible = MsoTriState.msoFalse Then ' If the second value of adjustment is init_moon_value and the element is NOT visible, then display the shape
+                        If moonValue = init_moon_value And oMoon.Visible = MsoTriState.msoFalse Then ' If the second value of adjustment is init_moon_value and the element is NOT visible, then display the shape
                             oMoon.Visible = MsoTriState.msoTrue
                             oMoon.Adjustments(2) = init_moon_value + increment ' And increment the value
-                        ElseIf moonImplied Mod increment = 0 Then ' Else, if the second value of adjustment is a multiple of the increment -> Either increment or hide (in case of the last shape case)
-                            If moonImplied = init_moon_value And oMoon.Visible = MsoTriState.msoTrue Then ' If second value of adjustment is init_moon_value and the element is visible, then hide the element
+                        ElseIf moonValue Mod increment = 0 Then ' Else, if the second value of adjustment is a multiple of the increment -> Either increment or hide (in case of the last shape case)
+                            If moonValue = init_moon_value And oMoon.Visible = MsoTriState.msoTrue Then ' If second value of adjustment is init_moon_value and the element is visible, then hide the element
                                 If editingDocWindow.Selection.ShapeRange.Count = 1 Then ' Special case: if a single shape is selected, hide the moon and select its parent group
                                     oMoon.Visible = MsoTriState.msoFalse
                                     ' Selecting the parent group keeps the selection on the chart
@@ -294,11 +294,11 @@ Partial Public NotInheritable Class ThisAddIn
                             ' Adding 45 gives 135, and shifting back gives -45, the next step
                             ' above -60. The shift makes inputs from -180 upward non-negative, so
                             ' Mod rounds down rather than toward zero.
-                            moonImplied -= start_value ' Correct the value: first shift the moonValue by the start_value
-                            moonImplied -= moonImplied Mod increment ' then remove the closest multiple of increment (always > 0 as input is always positive)
-                            moonImplied += increment ' then add exactly one increment
-                            moonImplied += start_value ' then (unshift the value) re-shift by start_value
-                            oMoon.Adjustments(2) = moonImplied
+                            moonValue -= start_value ' Correct the value: first shift the moonValue by the start_value
+                            moonValue -= moonValue Mod increment ' then remove the closest multiple of increment (always > 0 as input is always positive)
+                            moonValue += increment ' then add exactly one increment
+                            moonValue += start_value ' then (unshift the value) re-shift by start_value
+                            oMoon.Adjustments(2) = moonValue
                         End If
                     End If
                 Next

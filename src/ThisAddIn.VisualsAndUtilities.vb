@@ -35,12 +35,12 @@ Partial Public NotInheritable Class ThisAddIn
             If Not IsNothing(DocWindow) Then
                 Utilities.Log("InsertAboveTitleTracker", Journal.EntryType.Telemetry)
                 Dim Slide As PowerPoint.Slide = DocWindow.View.Slide
-                Dim ATT As PowerPoint.Shape = mVisualFactory.GetAboveTitleTracker()
-                If Not IsNothing(ATT) Then
+                Dim bankShape As PowerPoint.Shape = mVisualFactory.GetAboveTitleTracker()
+                If Not IsNothing(bankShape) Then
                     ' Copy and Paste go through the system clipboard, so whatever the user had
                     ' copied is replaced. Paste puts the copy on the slide shown in the active
                     ' window.
-                    ATT.Copy()
+                    bankShape.Copy()
                     Slide.Shapes.Paste()
                 End If
             End If
@@ -53,9 +53,9 @@ Partial Public NotInheritable Class ThisAddIn
             If Not IsNothing(DocWindow) Then
                 Utilities.Log("InsertBreadcrumb", Journal.EntryType.Telemetry)
                 Dim Slide As PowerPoint.Slide = DocWindow.View.Slide
-                Dim ATT As PowerPoint.Shape = mVisualFactory.GetBreadcrumb()
-                If Not IsNothing(ATT) Then
-                    ATT.Copy()
+                Dim bankShape As PowerPoint.Shape = mVisualFactory.GetBreadcrumb()
+                If Not IsNothing(bankShape) Then
+                    bankShape.Copy()
                     Slide.Shapes.Paste()
                 End If
             End If
@@ -68,9 +68,9 @@ Partial Public NotInheritable Class ThisAddIn
             If Not IsNothing(DocWindow) Then
                 Utilities.Log("InsertSourceBox", Journal.EntryType.Telemetry)
                 Dim Slide As PowerPoint.Slide = DocWindow.View.Slide
-                Dim ATT As PowerPoint.Shape = mVisualFactory.GetSourceBox()
-                If Not IsNothing(ATT) Then
-                    ATT.Copy()
+                Dim bankShape As PowerPoint.Shape = mVisualFactory.GetSourceBox()
+                If Not IsNothing(bankShape) Then
+                    bankShape.Copy()
                     Slide.Shapes.Paste()
                 End If
             End If
@@ -83,9 +83,9 @@ Partial Public NotInheritable Class ThisAddIn
             If Not IsNothing(DocWindow) Then
                 Utilities.Log("InsertFootnoteBox", Journal.EntryType.Telemetry)
                 Dim Slide As PowerPoint.Slide = DocWindow.View.Slide
-                Dim ATT As PowerPoint.Shape = mVisualFactory.GetNotesBox()
-                If Not IsNothing(ATT) Then
-                    ATT.Copy()
+                Dim bankShape As PowerPoint.Shape = mVisualFactory.GetNotesBox()
+                If Not IsNothing(bankShape) Then
+                    bankShape.Copy()
                     Slide.Shapes.Paste()
                 End If
             End If
@@ -97,12 +97,12 @@ Partial Public NotInheritable Class ThisAddIn
             Dim DocWindow As PowerPoint.DocumentWindow = GetActiveEditingDocWindow()
             If Not IsNothing(DocWindow) Then
                 Dim Slide As PowerPoint.Slide = DocWindow.View.Slide
-                Dim ATT As PowerPoint.Shape = mVisualFactory.GetPageNumberBox()
+                Dim bankShape As PowerPoint.Shape = mVisualFactory.GetPageNumberBox()
                 ' Logged before the null check, so the entry is written even when no shape is
                 ' returned.
                 Utilities.Log("InsertPageNumber", Journal.EntryType.Telemetry)
-                If Not IsNothing(ATT) Then
-                    ATT.Copy()
+                If Not IsNothing(bankShape) Then
+                    bankShape.Copy()
                     Slide.Shapes.Paste()
                 End If
             End If
@@ -115,12 +115,12 @@ Partial Public NotInheritable Class ThisAddIn
             If Not IsNothing(DocWindow) Then
                 Utilities.Log("InsertHeadedBox", Journal.EntryType.Telemetry)
                 Dim Slide As PowerPoint.Slide = DocWindow.View.Slide
-                Dim ATT As PowerPoint.Shape = mVisualFactory.GetHeadedBox()
-                If Not IsNothing(ATT) Then
+                Dim bankShape As PowerPoint.Shape = mVisualFactory.GetHeadedBox()
+                If Not IsNothing(bankShape) Then
                     ' Centred on the source shape before copying, so the pasted copy keeps the
                     ' centred position.
-                    CenterShapeOnSlide(ATT)
-                    ATT.Copy()
+                    CenterShapeOnSlide(bankShape)
+                    bankShape.Copy()
                     Slide.Shapes.Paste()
                 End If
             End If
@@ -133,10 +133,10 @@ Partial Public NotInheritable Class ThisAddIn
             If Not IsNothing(DocWindow) Then
                 Utilities.Log("InsertCallout", Journal.EntryType.Telemetry)
                 Dim Slide As PowerPoint.Slide = DocWindow.View.Slide
-                Dim ATT As PowerPoint.Shape = mVisualFactory.GetCallout()
-                If Not IsNothing(ATT) Then
-                    CenterShapeOnSlide(ATT)
-                    ATT.Copy()
+                Dim bankShape As PowerPoint.Shape = mVisualFactory.GetCallout()
+                If Not IsNothing(bankShape) Then
+                    CenterShapeOnSlide(bankShape)
+                    bankShape.Copy()
                     Slide.Shapes.Paste()
                 End If
             End If
@@ -151,9 +151,9 @@ Partial Public NotInheritable Class ThisAddIn
                 ' that entry.
                 Utilities.Log("InsertAnnotation", Journal.EntryType.Telemetry)
                 Dim Slide As PowerPoint.Slide = DocWindow.View.Slide
-                Dim ATT As PowerPoint.Shape = mVisualFactory.GetStamp()
-                If Not IsNothing(ATT) Then
-                    ATT.Copy()
+                Dim bankShape As PowerPoint.Shape = mVisualFactory.GetStamp()
+                If Not IsNothing(bankShape) Then
+                    bankShape.Copy()
                     Slide.Shapes.Paste()
                 End If
             End If
@@ -206,9 +206,9 @@ Partial Public NotInheritable Class ThisAddIn
             Next
         End If
 
-        Dim thePres As PowerPoint.Slides = Globals.ThisAddIn.Application.ActivePresentation.Slides
+        Dim presentationSlides As PowerPoint.Slides = Globals.ThisAddIn.Application.ActivePresentation.Slides
         ' Count + 1 places the new slide at the end.
-        Dim newSlide As PowerPoint.Slide = thePres.AddSlide(thePres.Count + 1, cLayout)
+        Dim newSlide As PowerPoint.Slide = presentationSlides.AddSlide(presentationSlides.Count + 1, cLayout)
 
         ' Add title if possible, otherwise create a form that retains the layout branding
         Dim titleAdded As Boolean = False
@@ -227,17 +227,17 @@ Partial Public NotInheritable Class ThisAddIn
             Next
 
             If Not titleAdded Then
-                Dim cHeight As Integer = 10
-                Dim cWidth As Integer = 10
+                Dim marginTop As Integer = 10
+                Dim marginLeft As Integer = 10
                 ' Example: a 960 x 540 slide gives a box at (10, 10), 940 wide and 530 high. The
                 ' height subtracts the margin once, so the box reaches the bottom edge. Either
                 ' size is at least 100 on very small slides.
-                Dim c_width As Integer = CInt(DocWindow.Presentation.PageSetup.SlideWidth - (cWidth * 2))
-                c_width = Math.Max(c_width, 100)
+                Dim boxWidth As Integer = CInt(DocWindow.Presentation.PageSetup.SlideWidth - (marginLeft * 2))
+                boxWidth = Math.Max(boxWidth, 100)
 
-                Dim c_height As Integer = CInt(DocWindow.Presentation.PageSetup.SlideHeight - (cHeight * 1))
-                c_height = Math.Max(c_height, 100)
-                Dim titleBox As PowerPoint.Shape = newSlide.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, cWidth, cHeight, c_width, c_height)
+                Dim boxHeight As Integer = CInt(DocWindow.Presentation.PageSetup.SlideHeight - (marginTop * 1))
+                boxHeight = Math.Max(boxHeight, 100)
+                Dim titleBox As PowerPoint.Shape = newSlide.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, marginLeft, marginTop, boxWidth, boxHeight)
                 titleBox.TextFrame2.TextRange.Text = title
                 titleAdded = True
 
@@ -251,9 +251,9 @@ Partial Public NotInheritable Class ThisAddIn
             End If
         End If
 
-        If thePres IsNot Nothing Then
+        If presentationSlides IsNot Nothing Then
             ' Releases only the Slides collection reference; newSlide is returned and stays live.
-            If System.Runtime.InteropServices.Marshal.IsComObject(thePres) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(thePres)
+            If System.Runtime.InteropServices.Marshal.IsComObject(presentationSlides) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(presentationSlides)
         End If
 
         Return newSlide
@@ -314,10 +314,10 @@ Partial Public NotInheritable Class ThisAddIn
         End Try
 
         'Check that the background and foreground are same shape
-        Dim val1 As Boolean = ((shp.GroupItems(1).Left = shp.GroupItems(2).Left) And (shp.GroupItems(1).Top = shp.GroupItems(2).Top))
+        Dim samePosition As Boolean = ((shp.GroupItems(1).Left = shp.GroupItems(2).Left) And (shp.GroupItems(1).Top = shp.GroupItems(2).Top))
         ' Compared with exact equality, so items that differ by any fraction of a point fail.
-        Dim val2 As Boolean = ((shp.GroupItems(1).Width = shp.GroupItems(2).Width) And (shp.GroupItems(1).Height = shp.GroupItems(2).Height))
-        If ((val1) And (val2)) = False Then
+        Dim sameSize As Boolean = ((shp.GroupItems(1).Width = shp.GroupItems(2).Width) And (shp.GroupItems(1).Height = shp.GroupItems(2).Height))
+        If ((samePosition) And (sameSize)) = False Then
             Return False
         End If
 

@@ -242,7 +242,7 @@ Partial Public NotInheritable Class ThisAddIn
 
     Public Property TelemetryOn As Boolean
         Get
-            Return CBool(Utilities.journal.TelemetryActivated)
+            Return Utilities.journal.TelemetryActivated
         End Get
         Set(ByVal value As Boolean)
             Utilities.journal.TelemetryActivated = value
@@ -319,7 +319,7 @@ Partial Public NotInheritable Class ThisAddIn
     ''' ActivateKeyboardHook adds KeyUp. Only the Down state below acts, so each shortcut fires once
     ''' per press.
     ''' </summary>
-    Private Sub KeyboardHook_KeyUp(ByVal sender As Object, ByVal e As KeyboardHookEventArgs) Handles kbh.KeyDown
+    Private Sub KeyboardHook_KeyEvent(ByVal sender As Object, ByVal e As KeyboardHookEventArgs) Handles kbh.KeyDown
         ' Without access, the handler returns before touching Block.
         If AccessGranted = False Then Exit Sub
         ' Keys pass through to the presentation program unless a shortcut below matches and sets
@@ -466,13 +466,13 @@ Partial Public NotInheritable Class ThisAddIn
 
 
         If IsNothing(kbh) = False Then
-            RemoveHandler kbh.KeyUp, AddressOf KeyboardHook_KeyUp
+            RemoveHandler kbh.KeyUp, AddressOf KeyboardHook_KeyEvent
             kbh.Dispose()
             kbh = Nothing
         End If
         If IsNothing(kbh) Then
             kbh = New LocalKeyboardHook()
-            AddHandler kbh.KeyUp, AddressOf KeyboardHook_KeyUp
+            AddHandler kbh.KeyUp, AddressOf KeyboardHook_KeyEvent
             mKeyboardShortcutsActivated = True
             RaiseEvent KeyboardShortcutsSwitched(mKeyboardShortcutsActivated)
         End If
@@ -485,7 +485,7 @@ Partial Public NotInheritable Class ThisAddIn
 
 
         If IsNothing(kbh) = False Then
-            RemoveHandler kbh.KeyUp, AddressOf KeyboardHook_KeyUp
+            RemoveHandler kbh.KeyUp, AddressOf KeyboardHook_KeyEvent
             kbh.Dispose()
             mKeyboardShortcutsActivated = False
             RaiseEvent KeyboardShortcutsSwitched(mKeyboardShortcutsActivated)

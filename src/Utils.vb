@@ -21,7 +21,7 @@ Module Utils
             vArray(j) = vTemp
         End If
     End Sub
-    Public Function ArrayLenght(ByRef a As Object)
+    Public Function ArrayLength(ByRef a As Object)
         If Not IsArray(a) Then Return Nothing
         If IsNothing(a) Then Return Nothing
         ' Example: bounds 0 to 4 give 5.
