@@ -59,7 +59,7 @@ Public Class Journal
     ''' Uploads the kept telemetry entries to the SFTP server of the settings, as a new file named
     ''' after this machine and the time. False when there is nothing to send or no server is set.
     ''' </summary>
-    Public Shared Async Function UploadTelemetryToFTPAsync() As Task(Of Boolean)
+    Public Shared Async Function UploadTelemetryToSftpAsync() As Task(Of Boolean)
         Dim settings = My.Settings
         If String.IsNullOrEmpty(settings.telemetryServer) OrElse Not File.Exists(TelemetryFilePath) Then Return False
         Dim content As Byte()

@@ -34,12 +34,12 @@ Public Class ParagraphStyleParameters
 
     Public Sub SaveToFile()
         ' The folder is created when missing; any error in writing is ignored.
-        Dim sIniFile As String = Environ("AppData") & "\Microsoft\AddIns\Lanreza"
+        Dim settingsFolder As String = Environ("AppData") & "\Microsoft\AddIns\Lanreza"
         Try
-            Directory.CreateDirectory(sIniFile)
+            Directory.CreateDirectory(settingsFolder)
             ' Each line is a label, a colon and the value. On load, lines are split on the colon
             ' and labels must match exactly, so labels must stay identical and contain no colon.
-            Using FileWriter As StreamWriter = New StreamWriter(Path.Combine(sIniFile, "bullets.txt"), False)
+            Using FileWriter As StreamWriter = New StreamWriter(Path.Combine(settingsFolder, "bullets.txt"), False)
                 FileWriter.WriteLine("Character for bullets level 1:" & BulletCharLevel1)
                 FileWriter.WriteLine("Character for bullets level 2:" & BulletCharLevel2)
                 FileWriter.WriteLine("Character for bullets level 3:" & BulletCharLevel3)
@@ -88,10 +88,10 @@ Public Class ParagraphStyleParameters
     End Sub
 
     Public Sub LoadLastSavedParameters()
-        Dim sIniFile As String = Environ("AppData") & "\Microsoft\AddIns\Lanreza"
-        If FileExists(sIniFile & "\bullets.txt") Then
+        Dim settingsFolder As String = Environ("AppData") & "\Microsoft\AddIns\Lanreza"
+        If FileExists(settingsFolder & "\bullets.txt") Then
             Try
-                Using FileReader As New FileIO.TextFieldParser(sIniFile & "\bullets.txt")
+                Using FileReader As New FileIO.TextFieldParser(settingsFolder & "\bullets.txt")
                     FileReader.TextFieldType = FileIO.FieldType.Delimited
                     FileReader.Delimiters = New String() {":"}
                     FileReader.HasFieldsEnclosedInQuotes = False

@@ -95,27 +95,27 @@ Public Class Ribbon1
 
         ' Get the appropriate icon, depending on screen resolution and icon type (small, large)
         Dim idealSize As Integer = IdealIconSize(control)
-        Dim ideaImg As Bitmap = Nothing
+        Dim idealImg As Bitmap = Nothing
         ' IdealIconSize only ever returns 16, 20, 24, 32, 40, 48 or 64, so the 56 cut-off picks
         ' the 64-pixel set only for large icons at 192 dpi and above. Every other case gets the
         ' 32-pixel set and leaves Office to scale it. For example, a large icon at 144 dpi asks
         ' for 48 and receives the 32-pixel bitmap.
         If idealSize <= 56 Then
-            ideaImg = GetCommandIcon32(control.Id)
+            idealImg = GetCommandIcon32(control.Id)
         Else
-            ideaImg = GetCommandIcon64(control.Id)
+            idealImg = GetCommandIcon64(control.Id)
         End If
 
         ' Fail safe (The needed size may not be available)
-        If IsNothing(ideaImg) Then
+        If IsNothing(idealImg) Then
             If idealSize <= 56 Then
-                ideaImg = GetCommandIcon64(control.Id)
+                idealImg = GetCommandIcon64(control.Id)
             Else
-                ideaImg = GetCommandIcon32(control.Id)
+                idealImg = GetCommandIcon32(control.Id)
             End If
         End If
 
-        Return ideaImg
+        Return idealImg
     End Function
 
     ' List all icon according to ID of the command

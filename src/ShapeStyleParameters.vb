@@ -184,37 +184,37 @@ Public Class ShapeStyleParameters
         Public Property separatorLineThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
         Public Property separatorLineBrightness As Double
 
-        Public Property def_col_HeaderLineWeight As Integer
-        Public Property def_col_HeaderLineVisibilty As Microsoft.Office.Core.MsoTriState
-        Public Property def_col_HeaderLineDashStyle As Microsoft.Office.Core.MsoLineDashStyle
-        Public Property def_col_HeaderLineThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
-        Public Property def_col_HeaderFillVisible As Microsoft.Office.Core.MsoTriState
-        Public Property def_col_HeaderFillThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
-        Public Property def_col_HeaderFillBrightness As Double
+        Public Property colHeaderLineWeight As Integer
+        Public Property colHeaderLineVisibilty As Microsoft.Office.Core.MsoTriState
+        Public Property colHeaderLineDashStyle As Microsoft.Office.Core.MsoLineDashStyle
+        Public Property colHeaderLineThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
+        Public Property colHeaderFillVisible As Microsoft.Office.Core.MsoTriState
+        Public Property colHeaderFillThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
+        Public Property colHeaderFillBrightness As Double
 
-        Public Property def_col_HeaderTextAlign As Microsoft.Office.Core.MsoParagraphAlignment
-        Public Property def_col_HeaderTextVerticalAnchor As Microsoft.Office.Core.MsoVerticalAnchor
-        Public Property def_col_HeaderFontThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
-        Public Property def_col_HeaderFontBold As Microsoft.Office.Core.MsoTriState
-        Public Property def_col_HeaderAutosize As Microsoft.Office.Core.MsoAutoSize
+        Public Property colHeaderTextAlign As Microsoft.Office.Core.MsoParagraphAlignment
+        Public Property colHeaderTextVerticalAnchor As Microsoft.Office.Core.MsoVerticalAnchor
+        Public Property colHeaderFontThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
+        Public Property colHeaderFontBold As Microsoft.Office.Core.MsoTriState
+        Public Property colHeaderAutosize As Microsoft.Office.Core.MsoAutoSize
 
         Public Property rowHeaderSeparatorLineVisibility As Microsoft.Office.Core.MsoTriState
         Public Property rowHeaderSeparatorLineDashStyle As Microsoft.Office.Core.MsoLineDashStyle
         Public Property rowHeaderSeparatorLineThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
         Public Property rowHeaderSeparatorLineBrightness As Double
 
-        Public Property abc_row_HeaderLineWeight As Integer
-        Public Property abc_row_HeaderLineVisibilty As Microsoft.Office.Core.MsoTriState
-        Public Property abc_row_HeaderLineDashStyle As Microsoft.Office.Core.MsoLineDashStyle
-        Public Property abc_row_HeaderLineThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
-        Public Property abc_row_HeaderFillVisible As Microsoft.Office.Core.MsoTriState
-        Public Property abc_row_HeaderFillThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
-        Public Property abc_row_HeaderFillBrightness As Double
+        Public Property rowHeaderLineWeight As Integer
+        Public Property rowHeaderLineVisibilty As Microsoft.Office.Core.MsoTriState
+        Public Property rowHeaderLineDashStyle As Microsoft.Office.Core.MsoLineDashStyle
+        Public Property rowHeaderLineThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
+        Public Property rowHeaderFillVisible As Microsoft.Office.Core.MsoTriState
+        Public Property rowHeaderFillThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
+        Public Property rowHeaderFillBrightness As Double
 
-        Public Property abc_row_HeaderTextAlign As Microsoft.Office.Core.MsoParagraphAlignment
-        Public Property abc_row_HeaderTextVerticalAnchor As Microsoft.Office.Core.MsoVerticalAnchor
-        Public Property abc_row_HeaderFontThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
-        Public Property abc_row_HeaderFontBold As Microsoft.Office.Core.MsoTriState
+        Public Property rowHeaderTextAlign As Microsoft.Office.Core.MsoParagraphAlignment
+        Public Property rowHeaderTextVerticalAnchor As Microsoft.Office.Core.MsoVerticalAnchor
+        Public Property rowHeaderFontThemeColor As Microsoft.Office.Core.MsoThemeColorIndex
+        Public Property rowHeaderFontBold As Microsoft.Office.Core.MsoTriState
 
         Public Property cellBorder As Microsoft.Office.Core.MsoTriState
 
@@ -235,35 +235,35 @@ Public Class ShapeStyleParameters
             Me.separatorLineThemeColor = MsoThemeColorIndex.msoThemeColorDark1
             Me.separatorLineBrightness = 0.4
 
-            Me.def_col_HeaderLineWeight = 0
-            Me.def_col_HeaderLineVisibilty = MsoTriState.msoFalse
-            Me.def_col_HeaderLineDashStyle = MsoLineDashStyle.msoLineSolid
-            Me.def_col_HeaderLineThemeColor = MsoThemeColorIndex.msoThemeColorText2
-            Me.def_col_HeaderFillVisible = MsoTriState.msoFalse
-            Me.def_col_HeaderFillThemeColor = MsoThemeColorIndex.msoThemeColorText1
-            Me.def_col_HeaderFillBrightness = 0
-            Me.def_col_HeaderTextAlign = MsoParagraphAlignment.msoAlignCenter
-            Me.def_col_HeaderTextVerticalAnchor = MsoVerticalAnchor.msoAnchorBottom
-            Me.def_col_HeaderFontThemeColor = MsoThemeColorIndex.msoThemeColorText2
-            Me.def_col_HeaderFontBold = MsoTriState.msoTrue
-            Me.def_col_HeaderAutosize = MsoAutoSize.msoAutoSizeShapeToFitText
+            Me.colHeaderLineWeight = 0
+            Me.colHeaderLineVisibilty = MsoTriState.msoFalse
+            Me.colHeaderLineDashStyle = MsoLineDashStyle.msoLineSolid
+            Me.colHeaderLineThemeColor = MsoThemeColorIndex.msoThemeColorText2
+            Me.colHeaderFillVisible = MsoTriState.msoFalse
+            Me.colHeaderFillThemeColor = MsoThemeColorIndex.msoThemeColorText1
+            Me.colHeaderFillBrightness = 0
+            Me.colHeaderTextAlign = MsoParagraphAlignment.msoAlignCenter
+            Me.colHeaderTextVerticalAnchor = MsoVerticalAnchor.msoAnchorBottom
+            Me.colHeaderFontThemeColor = MsoThemeColorIndex.msoThemeColorText2
+            Me.colHeaderFontBold = MsoTriState.msoTrue
+            Me.colHeaderAutosize = MsoAutoSize.msoAutoSizeShapeToFitText
 
             Me.rowHeaderSeparatorLineDashStyle = MsoLineDashStyle.msoLineSolid
             Me.rowHeaderSeparatorLineThemeColor = MsoThemeColorIndex.msoThemeColorText2
             Me.rowHeaderSeparatorLineBrightness = 0
             Me.rowHeaderSeparatorLineVisibility = MsoTriState.msoTrue
 
-            Me.abc_row_HeaderLineWeight = 0
-            Me.abc_row_HeaderLineVisibilty = MsoTriState.msoFalse
-            Me.abc_row_HeaderLineDashStyle = MsoLineDashStyle.msoLineSolid
-            Me.abc_row_HeaderLineThemeColor = MsoThemeColorIndex.msoThemeColorAccent1
-            Me.abc_row_HeaderFillVisible = MsoTriState.msoTrue
-            Me.abc_row_HeaderFillThemeColor = MsoThemeColorIndex.msoThemeColorText2
-            Me.abc_row_HeaderFillBrightness = 0
-            Me.abc_row_HeaderTextAlign = MsoParagraphAlignment.msoAlignLeft
-            Me.abc_row_HeaderTextVerticalAnchor = MsoVerticalAnchor.msoAnchorMiddle
-            Me.abc_row_HeaderFontThemeColor = MsoThemeColorIndex.msoThemeColorBackground1
-            Me.abc_row_HeaderFontBold = MsoTriState.msoTrue
+            Me.rowHeaderLineWeight = 0
+            Me.rowHeaderLineVisibilty = MsoTriState.msoFalse
+            Me.rowHeaderLineDashStyle = MsoLineDashStyle.msoLineSolid
+            Me.rowHeaderLineThemeColor = MsoThemeColorIndex.msoThemeColorAccent1
+            Me.rowHeaderFillVisible = MsoTriState.msoTrue
+            Me.rowHeaderFillThemeColor = MsoThemeColorIndex.msoThemeColorText2
+            Me.rowHeaderFillBrightness = 0
+            Me.rowHeaderTextAlign = MsoParagraphAlignment.msoAlignLeft
+            Me.rowHeaderTextVerticalAnchor = MsoVerticalAnchor.msoAnchorMiddle
+            Me.rowHeaderFontThemeColor = MsoThemeColorIndex.msoThemeColorBackground1
+            Me.rowHeaderFontBold = MsoTriState.msoTrue
 
             Me.cellBorder = MsoTriState.msoFalse
 
@@ -292,25 +292,25 @@ Public Class ShapeStyleParameters
         ''' Starts from the cell base style, then overrides outline, fill and text. AutoSize is set
         ''' again at the end, replacing the msoAutoSizeNone from the base call.
         ''' </summary>
-        Public Sub StyleColHeader4(ByVal shp As PowerPoint.Shape)
+        Public Sub StyleColHeader(ByVal shp As PowerPoint.Shape)
             Dim shpstyleparams As New StandardTextBoxParameters
             shpstyleparams.StyleStandardTextBox(shp, MsoTriState.msoFalse)
             With shp.Line
-                .Weight = def_col_HeaderLineWeight
-                .Visible = Me.def_col_HeaderLineVisibilty
-                .DashStyle = Me.def_col_HeaderLineDashStyle
-                .ForeColor.ObjectThemeColor = Me.def_col_HeaderLineThemeColor
+                .Weight = colHeaderLineWeight
+                .Visible = Me.colHeaderLineVisibilty
+                .DashStyle = Me.colHeaderLineDashStyle
+                .ForeColor.ObjectThemeColor = Me.colHeaderLineThemeColor
             End With
 
             With shp.Fill
                 ' The fill colour is written only when the fill is shown. Otherwise the colour
                 ' from the base styling stays on the hidden fill.
-                If Me.def_col_HeaderFillVisible = Microsoft.Office.Core.MsoTriState.msoTrue Then
-                    .Visible = Me.def_col_HeaderFillVisible
-                    .ForeColor.ObjectThemeColor = Me.def_col_HeaderFillThemeColor
-                    .ForeColor.Brightness = Me.def_col_HeaderFillBrightness
+                If Me.colHeaderFillVisible = Microsoft.Office.Core.MsoTriState.msoTrue Then
+                    .Visible = Me.colHeaderFillVisible
+                    .ForeColor.ObjectThemeColor = Me.colHeaderFillThemeColor
+                    .ForeColor.Brightness = Me.colHeaderFillBrightness
                 Else
-                    .Visible = Me.def_col_HeaderFillVisible
+                    .Visible = Me.colHeaderFillVisible
                 End If
                 ' Runs in both branches, after visibility is set.
                 .Solid()
@@ -318,12 +318,12 @@ Public Class ShapeStyleParameters
 
             If shp.HasTextFrame Then
                 With shp.TextFrame2
-                    .VerticalAnchor = Me.def_col_HeaderTextVerticalAnchor
-                    .TextRange.Font.Fill.ForeColor.ObjectThemeColor = Me.def_col_HeaderFontThemeColor
+                    .VerticalAnchor = Me.colHeaderTextVerticalAnchor
+                    .TextRange.Font.Fill.ForeColor.ObjectThemeColor = Me.colHeaderFontThemeColor
                     .TextRange.Font.Fill.Solid()
-                    .TextRange.Font.Bold = Me.def_col_HeaderFontBold
-                    .TextRange.ParagraphFormat.Alignment = Me.def_col_HeaderTextAlign
-                    .AutoSize = Me.def_col_HeaderAutosize
+                    .TextRange.Font.Bold = Me.colHeaderFontBold
+                    .TextRange.ParagraphFormat.Alignment = Me.colHeaderTextAlign
+                    .AutoSize = Me.colHeaderAutosize
                 End With
             End If
 
@@ -333,7 +333,7 @@ Public Class ShapeStyleParameters
         ''' Same sequence as the column header, but AutoSize is left as the base call set it, so row
         ''' headers keep their size.
         ''' </summary>
-        Public Sub StyleRowHeader5(ByVal shp As PowerPoint.Shape)
+        Public Sub StyleRowHeader(ByVal shp As PowerPoint.Shape)
 
             'shape default cell style
 
@@ -341,30 +341,30 @@ Public Class ShapeStyleParameters
             shpstyleparams.StyleStandardTextBox(shp, MsoTriState.msoFalse)
 
             With shp.Line
-                .Weight = Me.abc_row_HeaderLineWeight
-                .Visible = Me.abc_row_HeaderLineVisibilty
-                .DashStyle = Me.abc_row_HeaderLineDashStyle
-                .ForeColor.ObjectThemeColor = Me.abc_row_HeaderLineThemeColor
+                .Weight = Me.rowHeaderLineWeight
+                .Visible = Me.rowHeaderLineVisibilty
+                .DashStyle = Me.rowHeaderLineDashStyle
+                .ForeColor.ObjectThemeColor = Me.rowHeaderLineThemeColor
             End With
 
             With shp.Fill
-                If Me.abc_row_HeaderFillVisible = Microsoft.Office.Core.MsoTriState.msoTrue Then
-                    .Visible = Me.abc_row_HeaderFillVisible
-                    .ForeColor.ObjectThemeColor = Me.abc_row_HeaderFillThemeColor
-                    .ForeColor.Brightness = Me.abc_row_HeaderFillBrightness
+                If Me.rowHeaderFillVisible = Microsoft.Office.Core.MsoTriState.msoTrue Then
+                    .Visible = Me.rowHeaderFillVisible
+                    .ForeColor.ObjectThemeColor = Me.rowHeaderFillThemeColor
+                    .ForeColor.Brightness = Me.rowHeaderFillBrightness
                 Else
-                    .Visible = Me.abc_row_HeaderFillVisible
+                    .Visible = Me.rowHeaderFillVisible
                 End If
                 .Solid()
             End With
 
             If shp.HasTextFrame Then
                 With shp.TextFrame2
-                    .VerticalAnchor = Me.abc_row_HeaderTextVerticalAnchor
-                    .TextRange.Font.Fill.ForeColor.ObjectThemeColor = Me.abc_row_HeaderFontThemeColor
+                    .VerticalAnchor = Me.rowHeaderTextVerticalAnchor
+                    .TextRange.Font.Fill.ForeColor.ObjectThemeColor = Me.rowHeaderFontThemeColor
                     .TextRange.Font.Fill.Solid()
-                    .TextRange.Font.Bold = Me.abc_row_HeaderFontBold
-                    .TextRange.ParagraphFormat.Alignment = Me.abc_row_HeaderTextAlign
+                    .TextRange.Font.Bold = Me.rowHeaderFontBold
+                    .TextRange.ParagraphFormat.Alignment = Me.rowHeaderTextAlign
                 End With
             End If
 

@@ -435,13 +435,13 @@ Partial Public NotInheritable Class ThisAddIn
                         ' column-header text and style.
                         If horIdx = 0 AndAlso ShapesTableForm.RowHeadersCB.Checked = True Then
                             theRect.TextFrame2.TextRange.Text = My.Resources.ResourceManager.GetString("RowHeader")
-                            mVisualStyle.ShapeTableStyle.StyleRowHeader5(theRect)
+                            mVisualStyle.ShapeTableStyle.StyleRowHeader(theRect)
                         End If
 
                         If ShapesTableForm.ColumnHeadersCB.Checked = True Then
                             If verIdx = 0 Then
                                 theRect.TextFrame2.TextRange.Text = My.Resources.ResourceManager.GetString("ColumnHeader")
-                                mVisualStyle.ShapeTableStyle.StyleColHeader4(theRect)
+                                mVisualStyle.ShapeTableStyle.StyleColHeader(theRect)
                             End If
                         End If
 
@@ -769,7 +769,7 @@ Partial Public NotInheritable Class ThisAddIn
                                 theRect.TextFrame2.TextRange.Text = defaultCellData
 
                                 If cellCounter = 1 And ShapesTableForm.RowHeadersCB.Checked Then
-                                    mVisualStyle.ShapeTableStyle.StyleRowHeader5(theRect)
+                                    mVisualStyle.ShapeTableStyle.StyleRowHeader(theRect)
                                 Else
                                     mVisualStyle.ShapeTableStyle.StyleCell(theRect)
                                 End If
@@ -777,7 +777,7 @@ Partial Public NotInheritable Class ThisAddIn
                                 ' Column-header styling runs after the row-header or cell styling,
                                 ' so the top-left cell ends up with the column-header style.
                                 If lncounter = 1 And ShapesTableForm.ColumnHeadersCB.Checked Then
-                                    mVisualStyle.ShapeTableStyle.StyleColHeader4(theRect)
+                                    mVisualStyle.ShapeTableStyle.StyleColHeader(theRect)
                                 End If
 
                                 ' Height and Top are set again after styling, so the rectangle

@@ -360,7 +360,7 @@ Partial Public NotInheritable Class ThisAddIn
         Try
             ' As an Async Sub this has no caller to receive exceptions, so the Catch below is the
             ' only place an upload failure is handled.
-            Dim result As Boolean = Await journal.UploadTelemetryToFTPAsync()
+            Dim result As Boolean = Await journal.UploadTelemetryToSftpAsync()
             If result = True Then
                 ' Stored data is voided only after a confirmed upload, so a failed attempt keeps
                 ' it for the next try.

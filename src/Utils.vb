@@ -28,8 +28,8 @@ Module Utils
         Return UBound(a) - LBound(a) + 1
     End Function
 
-    Public Sub Wait(mSeconds As Double)
-        Threading.Thread.Sleep(CInt(mSeconds))
+    Public Sub Wait(milliseconds As Double)
+        Threading.Thread.Sleep(CInt(milliseconds))
     End Sub
 
 End Module
