@@ -1191,9 +1191,10 @@ Public Class ShapeTable
 
 
     ''' <summary>
-    ''' columnIndex counts fields within a line and is passed as the second argument of Cell. rowIndex counts lines
-    ''' and is passed as the first. Separator columns and rows are skipped, so clipboard fields map
-    ''' only onto content cells. Text past the table edge finds no cell and is dropped.
+    ''' columnIndex counts fields within a line and is passed as the second argument of Cell.
+    ''' rowIndex counts lines and is passed as the first. Separator columns and rows are skipped, so
+    ''' clipboard fields map only onto content cells. Text past the table edge finds no cell and is
+    ''' dropped.
     ''' </summary>
     Public Sub PasteDataToShapes()
         If IsEmpty = True Then Exit Sub

@@ -81,7 +81,7 @@ Partial Public NotInheritable Class ThisAddIn
 
 			Log("CreateEmptyArrow", Journal.EntryType.Telemetry)
 
-			Const startX As Single = 496.9431 'using estimated slide startX, not exact from powerpoint
+			Const startX As Single = 496.9431 'using estimated slide width, not exact from powerpoint
 			Const startY As Single = 229.8874
 
 			'see microsoft\CustomUI\ribbon_controls.vb 

@@ -518,9 +518,10 @@ Partial Public NotInheritable Class ThisAddIn
                                 ' 100 + 300 + 4*10 = 440.
                                 Dim lineBottom As Single = lineTop + rowsNumber * cellHeight + (rowsNumber + horSeparatorsCount - 1) * cellSpacing
 
-                                ' vertSepBelowColHeader is true when the through-header box is unchecked.
-                                ' The line then starts below the header row and its gap, plus the
-                                ' gap below the header line when horizontal separators are on.
+                                ' vertSepBelowColHeader is true when the through-header box is
+                                ' unchecked. The line then starts below the header row and its gap,
+                                ' plus the gap below the header line when horizontal separators are
+                                ' on.
                                 If vertSepBelowColHeader = True Then
                                     If ShapesTableForm.ColumnHeadersCB.Checked = True Then
                                         lineTop = lineTop + cellHeight
@@ -683,10 +684,11 @@ Partial Public NotInheritable Class ThisAddIn
             rectRowsPlaced = 0
             separatorSlotsPlaced = 0
 
-            ' Each pass fills one line slot out of totalRowsCount. A slot is a row of rectangles,
-            ' a full-width horizontal separator, or the column-header separator. rectRowsPlaced counts
-            ' the rectangle rows placed and separatorSlotsPlaced counts the separator slots placed. Every top
-            ' below is derived from both counts, so each branch must advance exactly one of them.
+            ' Each pass fills one line slot out of totalRowsCount. A slot is a row of rectangles, a
+            ' full-width horizontal separator, or the column-header separator. rectRowsPlaced counts
+            ' the rectangle rows placed and separatorSlotsPlaced counts the separator slots placed.
+            ' Every top below is derived from both counts, so each branch must advance exactly one
+            ' of them.
             While (lncounter < totalRowsCount + 1)
                 cellCounter = 1
                 rectCounter = 0

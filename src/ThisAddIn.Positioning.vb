@@ -222,8 +222,8 @@ Partial Public NotInheritable Class ThisAddIn
                         currentShape.Top = rowTop
                         ' The next column starts after this shape's own width plus the column
                         ' spacing. Columns therefore follow each shape's width rather than a fixed
-                        ' cell width. Example: widths 50 and spacing 10 put three columns at gridLeft,
-                        ' gridLeft+60 and gridLeft+120.
+                        ' cell width. Example: widths 50 and spacing 10 put three columns at
+                        ' gridLeft, gridLeft+60 and gridLeft+120.
                         nextLeft = CInt(nextLeft + currentShape.Width)
                         nextLeft = nextLeft + columnsPadding
                         ' A row's height is its tallest shape, so shapes in a row never overlap
